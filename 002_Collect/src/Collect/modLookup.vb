@@ -1,0 +1,189 @@
+Imports System.IO
+Namespace Collect
+Module modLookup
+    Private fd As FieldDefinition
+    Public LastItemAdded As String = ""
+    Public aSelectedValues As ArrayList
+    Public SelectedValue As String
+    Public CancelMultiSelectLookup As Boolean = False
+    Public CancelSelectLookup As Boolean = False
+
+    ''' <summary>
+    ''' aiLookupNo counts lookup fields from 1 in field definition order.
+    ''' </summary>
+    Public Sub SetupLookup(ByVal aiLookupNo As Integer, ByRef ofrmMain2 As frmMain2)
+
+        Dim frm As New frmSetupLookup
+
+        GetLookupDef(aiLookupNo)
+
+        frm.Text = "Setup " & fd.DisplayName
+        frm.oMainForm2 = ofrmMain2
+        frm.DataName = fd.Name
+        frm.DisplayName = fd.DisplayName
+
+        frm.ShowDialog()
+
+
+    End Sub
+
+
+    ''' <summary>
+    ''' Leaves fd on the matching field; a number above the lookup count leaves fd on the last
+    ''' definition scanned.
+    ''' </summary>
+    Private Sub GetLookupDef(ByVal aiLookupNo As Integer)
+
+        ' Get field def. for this lookup
+        Dim MyCount As Integer = 0
+        Dim i As Integer
+
+        For i = 0 To aFieldDefinitions.Count - 1
+            fd = DirectCast(aFieldDefinitions(i), FieldDefinition)
+            If fd.Lookup Then
+                MyCount = MyCount + 1
+                If MyCount = aiLookupNo Then
+                    Exit For
+                End If
+            End If
+        Next i
+
+    End Sub
+
+    ''' <summary>
+    ''' Appends asItem to the list file beside the database unless a line already matches it
+    ''' ignoring case and outer spaces; abItemExists reports which happened.
+    ''' </summary>
+    Public Sub AddItemToLookupFile(ByVal asDataName As String, _
+                                   ByVal asItem As String, ByRef abItemExists As Boolean)
+
+        Dim MyPath As String = StripBackSlash(PathName(CurrentDatabasePath))
+        Dim TempPath As String = StripBackSlash(PathName(Application.ExecutablePath))
+        Dim MyPath2 As String = MyPath & "\" & asDataName & ".txt"
+        Dim TempPath2 As String = TempPath & "\" & asDataName & ".default"
+        Dim MyPath2Tmp As String = MyPath2 & ".tmp"
+        Dim MyPath2Bak As String = MyPath2 & ".bak"
+
+        Dim hFileIn, hFileOut As Integer
+        Dim aLine As String
+
+
+        ' A missing list is seeded from the .default file beside the executable, or else created
+        ' empty, so the read below has a file.
+        If Not File.Exists(MyPath2) Then
+            If File.Exists(TempPath2) Then
+                Try
+                    File.Copy(TempPath2, MyPath2)
+                Catch ex As Exception
+                    ShowErrorMessage(ex)
+                    Return
+                End Try
+            Else
+                hFileIn = FreeFile()
+                FileOpen(hFileIn, MyPath2, OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
+                FileClose(hFileIn)
+            End If
+        End If
+
+
+        hFileIn = FreeFile()
+        FileOpen(hFileIn, MyPath2, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
+        fo = fo + 1
+
+        abItemExists = False
+        If File.Exists(MyPath2) Then
+            Do While Not EOF(hFileIn)
+                aLine = LineInput(hFileIn)
+                If aLine <> "" Then
+                    If Trim(UCase(aLine)) = Trim(UCase(asItem)) Then
+                        abItemExists = True
+                        Exit Do
+                    End If
+                End If
+            Loop
+        End If
+
+
+        hFileOut = FreeFile()
+        FileOpen(hFileOut, MyPath2Tmp, OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
+        fo = fo + 1
+
+        ' Create a new modified file (in tmp file).
+        If Not abItemExists Then
+
+            ' Close those files now (to release access for move commands later).
+            FileClose(hFileIn)
+            fc = fc + 1
+
+            ' Reopened to copy from the first line, since the duplicate check may have stopped
+            ' partway.
+            hFileIn = FreeFile()
+            FileOpen(hFileIn, MyPath2, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
+            fo = fo + 1
+            If File.Exists(MyPath2) Then
+                Do While Not EOF(hFileIn)
+                    aLine = LineInput(hFileIn)
+                    ' Blank lines are dropped from the rewritten list.
+                    If aLine <> "" Then
+                        PrintLine(hFileOut, aLine)
+                    End If
+                Loop
+            End If
+
+            PrintLine(hFileOut, asItem)
+            LastItemAdded = asItem
+        End If
+
+
+        FileClose(hFileIn)
+        fc = fc + 1
+        FileClose(hFileOut)
+        fc = fc + 1
+
+
+        ' Nothing was added: keep the primary file and drop the tmp file.
+        If abItemExists Then
+            Try
+                File.Delete(MyPath2Tmp)
+            Catch ex As Exception
+                ShowErrorMessage(ex)
+            End Try
+            Return
+        End If
+
+        ' Remove old backup file,
+        Try
+            If File.Exists(MyPath2Bak) Then
+                Kill(MyPath2Bak)
+            End If
+        Catch ex As Exception
+            ShowErrorMessage(ex)
+        End Try
+
+        ' move current primary file to backup file,
+        Try
+            ' File.Move fails when the target exists, so the primary is moved aside first; the
+            ' .bak keeps the old list until the new file is in place.
+            File.Move(MyPath2, MyPath2Bak)
+        Catch ex As Exception
+            ShowErrorMessage(ex)
+        End Try
+
+        ' move modified file to primary file,
+        Try
+            File.Move(MyPath2Tmp, MyPath2)
+        Catch ex As Exception
+            ShowErrorMessage(ex)
+        End Try
+
+        ' then remove backup file.
+        Try
+            File.Delete(MyPath2Bak)
+        Catch ex As Exception
+            ShowErrorMessage(ex)
+        End Try
+
+    End Sub
+
+End Module
+End Namespace
