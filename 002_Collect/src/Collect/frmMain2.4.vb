@@ -560,7 +560,7 @@ Partial Public Class frmMain2
                         oFieldImage = New FieldImage
                         oFieldImage.ImageIndex = oFieldDefinition.ImageIndex
                         oFieldImage.oBitmap = New Bitmap(oTextBox.Text)
-                        oFieldImage.Extension = FileExtension(oTextBox.Text)
+                        oFieldImage.Extension = modPath.FileExtension(oTextBox.Text)
                         oFieldImage.Filename = oTextBox.Text
 
                         If Not oFieldImage.oBitmap Is Nothing Then

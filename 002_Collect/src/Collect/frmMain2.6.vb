@@ -61,7 +61,7 @@ Partial Public Class frmMain2
 							O = New FieldImage
 							O.ImageIndex = lvl1.ImageIndex
 							O.oBitmap = New Bitmap(sFileName)
-							O.Extension = FileExtension(sFileName)
+							O.Extension = modPath.FileExtension(sFileName)
 							O.Filename = sFileName
 
 							If (Not O.oBitmap Is Nothing) Then

@@ -9,15 +9,15 @@ Module modCommon
     Public FolderSelected As String = ""
 
     ''' <summary>
-    ''' Returns everything before the last "\", e.g. "C:\a\b.txt" gives "C:\a". Trimmed input
-    ''' without "\" comes back whole.
+    ''' Returns everything before the last "\" or "/", e.g. "C:\a\b.txt" gives "C:\a". Trimmed
+    ''' input without either comes back whole.
     ''' </summary>
     Public Function PathName(ByVal asFilename As String) As String
 
 
         asFilename = Trim(asFilename)
         For lIndex As Integer = Len(asFilename) To 1 Step -1
-            If Mid(asFilename, lIndex, 1) = "\" Then
+            If Mid(asFilename, lIndex, 1) = "\" OrElse Mid(asFilename, lIndex, 1) = "/" Then
                 asFilename = Left(asFilename, lIndex - 1)
                 Exit For
             End If
@@ -28,14 +28,14 @@ Module modCommon
     End Function
 
     ''' <summary>
-    ''' Returns everything after the last "\". Input without "\" comes back whole.
+    ''' Returns everything after the last "\" or "/". Input without either comes back whole.
     ''' </summary>
     Public Function FileName(ByVal asFilename As String) As String
 
 
         asFilename = Trim(asFilename)
         For lIndex As Integer = Len(asFilename) To 1 Step -1
-            If Mid(asFilename, lIndex, 1) = "\" Then
+            If Mid(asFilename, lIndex, 1) = "\" OrElse Mid(asFilename, lIndex, 1) = "/" Then
                 asFilename = Mid(asFilename, lIndex + 1)
                 Exit For
             End If

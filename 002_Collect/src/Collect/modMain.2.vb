@@ -4,7 +4,7 @@ Option Explicit On
 Imports System.Drawing.Printing
 
 Namespace Collect
-Module modMain
+Partial Module modMain
 
 #Region "Common Variables"
   Public CollectionType As String = "PASSWORD"
@@ -464,10 +464,10 @@ Module modMain
             LineCounter = LineCounter + 1
             ReportLine = New ReportLine
             ReportLine.Line = LineCounter
-            ReportLine.a = Trim(line)
+            ReportLine.Text = Trim(line)
 
             aReportDataColumns = New ArrayList
-            ParseReportDataColumns(ReportLine.a, aReportDataColumns)
+            ParseReportDataColumns(ReportLine.Text, aReportDataColumns)
             ReportLine.ReportDataColumns = aReportDataColumns
 
             aReportLines.Add(ReportLine)
@@ -739,7 +739,7 @@ GetNextLine:
       ' "Status", and anything else gets an "s". A display name ending in "ay" or "ey" still takes
       ' the "ies" form.
       If LCase(Right(newDisplayName, 2)) = "ch" Then
-        .PluralName = Left(newDisplayName, Len(newDisplayName) - 2) & "es"
+        .PluralName = newDisplayName & "es"
       ElseIf LCase(Right(newDisplayName, 1)) = "y" Then
         .PluralName = Left(newDisplayName, Len(newDisplayName) - 1) & "ies"
       ElseIf LCase(Right(newDisplayName, 1)) = "s" Then
@@ -771,11 +771,11 @@ GetNextLine:
       Dim aReportLine As ReportLine
       aReportLine = New ReportLine
       aReportLine.Line = 1
-      aReportLine.a = "*Lookup:" & newName & "*"
+      aReportLine.Text = "*Lookup:" & newName & "*"
 
       Dim aReportDataColumns As ArrayList
       aReportDataColumns = New ArrayList
-      ParseReportDataColumns(aReportLine.a, aReportDataColumns)
+      ParseReportDataColumns(aReportLine.Text, aReportDataColumns)
       aReportLine.ReportDataColumns = aReportDataColumns
 
       aReportLines.Add(aReportLine)
@@ -789,9 +789,6 @@ GetNextLine:
 #End Region
 
 #Region "Error Message"
-  Public Sub ShowErrorMessage(ByVal x As Exception)
-    MsgBox("Error. " & x.Message, MsgBoxStyle.OkOnly, "Error")
-  End Sub
   Public Function ShowErrorMessageContinue(ByVal x As Exception) As Boolean
     If MsgBox("Error. " & x.Message & vbCrLf & "Continue processing?", MsgBoxStyle.YesNo, "Error") = MsgBoxResult.Yes Then
       Return True

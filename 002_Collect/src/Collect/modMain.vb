@@ -2,43 +2,32 @@ Option Strict Off
 Option Explicit On
 
 Namespace Collect
-Module modMain
+Partial Module modMain
 	
 	''' <summary>
 	''' ItemName, PluralItemName, AppName, VersionNumber and CollectionType fill the help template
 	''' placeholders.
 	''' </summary>
-	Public PluralItemName As String
-	Public ItemName As String
 	
 	Public PluralItemNames As String
 	Public ItemNames As String
 	
-	Public AppName As String
-	Public CollectionType As String
-	Public VersionNumber As String
-	Public AppIcon As System.Drawing.Icon
 	
-	Public CurrentDatabasePath As String
 	
 	''' <summary>
 	''' These paths are built from the executable's folder when the module initialises.
 	''' </summary>
 	Public FieldDefinitionFile As String = StripBackSlash(PathName(Application.ExecutablePath)) & "\fieldsdefinitions.xml"
 	Public TemplateDefinitionFile As String = StripBackSlash(PathName(Application.ExecutablePath)) & "\templatesdefinitions.xml"
-	Public DatabaseDefinitionFile As String = StripBackSlash(PathName(Application.ExecutablePath)) & "\databases.xml"
 	
 	'Sort order for images (not title fields)
     Public sImagesOrder As String
     Public aImages As ArrayList
 	Public aOtherImages As ArrayList
 	
-	Public aFieldDefinitions As ArrayList
 	Public aTemplateDefinitions As ArrayList
-	Public aDatabaseDefinitions As ArrayList
     Public aSpecialFieldSorts As ArrayList
 
-    Public oGridSearching As frmGridSearching
 	
 	''' <summary>
 	''' Style 16 shows the critical-stop icon. asMsg is appended after a blank line.

@@ -126,7 +126,7 @@ Module modReport
 		
 		If rd.ReportLines.Count = 1 Then
 			rl = rd.ReportLines.Item(0)
-			sTemp = rl.RptLine
+			sTemp = rl.Text
 			' A single report line starting with *LOOKUP: turns the report into a plain sorted
 			' list of the lines of a text file.
 			If UCase(Left(Trim(sTemp), 8)) = "*LOOKUP:" Then

@@ -96,5 +96,14 @@ Module modString
         StripHiLoBit = s
     End Function
 
+    ' ********************************************************************************
+    '   StrCmp      : Compares two strings as StrComp does.
+    '   Returns     : Integer  0 when equal, -1 or 1 otherwise
+    ' ********************************************************************************
+
+    Public Function StrCmp(ByVal asFirst As String, ByVal asSecond As String) As Integer
+        StrCmp = StrComp(asFirst, asSecond)
+    End Function
+
 End Module
 End Namespace
