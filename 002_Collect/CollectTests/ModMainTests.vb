@@ -123,7 +123,7 @@ Public Class ModMainTests
         Assert.Equal(1, rd.ReportLines.Count)
         Assert.Equal(3, CType(rd.ReportLines(0), ReportLine).ReportDataColumns.Count)
         Assert.True(Column(rd, 0, 0).Sorted)
-        Assert.Equal(0, Column(rd, 0, 0).DataElement)
+        Assert.Equal(-1, Column(rd, 0, 0).DataElement)
         Assert.Equal("Tags", Column(rd, 0, 1).DataField)
         Assert.Equal(2, Column(rd, 0, 1).DataElement)
         Assert.True(Column(rd, 0, 2).CalculateSum)

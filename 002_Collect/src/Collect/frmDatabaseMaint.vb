@@ -1,7 +1,8 @@
 Namespace Collect
 ''' <summary>
 ''' Name and path of a database for frmOpenDB. OK copies them into modMain.TempDatabaseName and
-''' TempDatabasePath; any other close leaves TempDatabaseName blank, read as cancelled.
+''' TempDatabasePath, which ends in "\" as the stored paths do; any other close leaves
+''' TempDatabaseName blank, read as cancelled.
 ''' </summary>
 Public Class frmDatabaseMaint
 
@@ -22,7 +23,7 @@ Public Class frmDatabaseMaint
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         TempDatabaseName = txtName.Text
-        TempDatabasePath = txtPath.Text
+        TempDatabasePath = AddBackSlash(txtPath.Text)
         Close()
     End Sub
 End Class

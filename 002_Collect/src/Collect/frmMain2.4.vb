@@ -383,7 +383,7 @@ Partial Public Class frmMain2
         If e.Modifiers = Keys.ControlKey Then Exit Sub
 
         Select Case e.KeyCode
-            Case Keys.T
+            Case Keys.T, Keys.F2
                 Dim oTextBox As TextBox
 
                 'Today

@@ -707,11 +707,7 @@ Partial Public Class frmMain2
         ' Pass the data file to a core file reading routine
         ' to load our records.
         Do Until EOF(hDataIn)
-            If FindDataname <> "" Then
-                DataFileReadRecord(dr, FindDataname, FindDatavalue)
-            Else
-                DataFileReadRecord(dr, "", "") ' No filter on the file
-            End If
+            DataFileReadRecord(dr, "", "") ' No filter on the file
 
             ' We know we're only dealing with one field.
             For idx = 0 To dr.Fields.Count() - 1

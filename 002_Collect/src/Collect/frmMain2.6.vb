@@ -256,8 +256,8 @@ Partial Public Class frmMain2
 	End Function
 
 	''' <summary>
-	''' A pending find name and value take priority over asValue. Otherwise the record is looked up
-	''' by the first field's name. The file is opened and closed on each read.
+	''' The record is looked up by the first field's name, also while a search filters the list. The
+	''' file is opened and closed on each read.
 	''' </summary>
 	Private Sub ReadData(ByVal asValue As String)
 		ShowSearchMessage()
@@ -267,11 +267,7 @@ Partial Public Class frmMain2
 
 		DataFileOpenRead()
 		dr = New DataRecord
-		If (FindDataname <> "") Then
-			DataFileReadRecord(dr, FindDataname, FindDatavalue)
-		Else
-			DataFileReadRecord(dr, lvl1.Name, asValue)
-		End If
+		DataFileReadRecord(dr, lvl1.Name, asValue)
 		DataFileClose()
 
 	End Sub

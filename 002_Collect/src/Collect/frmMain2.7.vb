@@ -23,6 +23,8 @@ Partial Public Class frmMain2
         Dim frm As New frmStartOver
         frm.ofrmMain2 = Me
         frm.ShowDialog()
+        ' The pictures were let go above, so the page is drawn again, erased or not.
+        LoadData()
     End Sub
 
     Private Sub mnuOpenDb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpenDb.Click
@@ -554,6 +556,8 @@ nextchar:
         SetChangesMade(False)
 
         EditItem()
+        mode = "add"
+        StatusBarPanel3.Text = UCase(mode)
     End Sub
 
 
@@ -740,6 +744,7 @@ nextchar:
                 mode = "select"
                 StatusBarPanel3.Text = UCase(mode)
                 EnableDisableFormControls()
+                DrawPage()
         End Select
     End Sub
 

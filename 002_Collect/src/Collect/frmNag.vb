@@ -35,6 +35,7 @@ Public Class frmNag
             ' After a rejected number the placeholder is restored, so the next Continue closes the
             ' form without another message.
             txtLicense.Text = "(Enter license)"
+            Me.DialogResult = DialogResult.None
         End If
     End Sub
 

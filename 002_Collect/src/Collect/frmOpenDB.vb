@@ -119,6 +119,9 @@ Public Class frmOpenDB
                 End Try
             End If
 
+            ' Pictures go in the images folder, made here as at start.
+            If Not System.IO.Directory.Exists(ImagePath("")) Then System.IO.Directory.CreateDirectory(ImagePath(""))
+
             ' This runs on failure too, so the main form reloads the restored database.
             Me.oMainForm2.Text = modMain.AppName & " (" & modMain.CurrentDatabaseName & ")"
 

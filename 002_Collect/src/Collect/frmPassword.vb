@@ -20,7 +20,7 @@ Public Class frmPassword
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        PasswordValid = (txtPassword.Text = GetSettingFromFile(REGAPP, "Settings", "Password", ""))
+        PasswordValid = (Trim(txtPassword.Text) = GetSettingFromFile(REGAPP, "Settings", "Password", ""))
         If Not PasswordValid Then
             MsgBox("Invalid password.", MsgBoxStyle.OkOnly, "Info")
         End If

@@ -20,7 +20,7 @@ Public Class frmPasswordSetup
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        SaveSettingToFile(REGAPP, "Settings", "Password", txtPassword.Text)
+        SaveSettingToFile(REGAPP, "Settings", "Password", Trim(txtPassword.Text))
         Close()
     End Sub
 End Class

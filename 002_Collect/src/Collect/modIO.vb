@@ -131,7 +131,7 @@ Module modIO
                         Else
                             ' With FindDataname "*", every field's value is tried against the
                             ' pattern and the field name does not matter.
-                            If FindDataname = "*" Then
+                            If asDataname = "*" Then
                                 iPos = InStr(CStr(aDR.Fields.Item(i)), "=")
                                 If iPos > 0 Then
                                     sFound2 = VB.Mid(CStr(aDR.Fields.Item(i)), iPos + 1)

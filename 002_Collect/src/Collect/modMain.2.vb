@@ -582,9 +582,10 @@ GetNextLine:
       If InStr(LCase(s), "^") > 0 Then SortedFlag = True
       If InStr(LCase(s), "<sum>") > 0 Then SumFlag = True
 
-      ' Val reads only the leading number and gives 0 when the segment has no parenthesis. So
-      ' "*Lookup:Site*" gives DataElement 0 and DataField "Lookup:Site".
+      ' Val reads only the leading number. A segment without a parenthesis keeps DataElement -1,
+      ' the whole value, so "*Lookup:Site*" gives DataElement -1 and DataField "Lookup:Site".
       Col = CInt(Val(SortFieldNumber))
+      If SortFieldNumber = "" Then Col = -1
 
       If s <> "" Then
         Dim reportDataColumn As ReportDataColumn

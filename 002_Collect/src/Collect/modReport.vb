@@ -414,6 +414,7 @@ Module modReport
 				fSelect.ShowDialog()
 				' Cancelling leaves before any data is read and before any preview is shown.
 				If CancelMultiSelectLookup Then
+					FindReportDataname = ""
 					Exit Sub
 				End If
 				
@@ -1082,7 +1083,7 @@ GotIt:
 				Case "int"
 					g.DrawString(GetDataValueByDataName(fd.Name), f, b, x + LabelColumnWidth, y)
 				Case "date"
-					g.DrawString(ConvertIOStringToStringDate(GetDataValueByDataName(fd.Name)), f, b, x + LabelColumnWidth, y)
+					g.DrawString(GetDataValueByDataName(fd.Name), f, b, x + LabelColumnWidth, y)
 				Case Else
 					If fd.Lookup And Not fd.AllowMultiple Then
 						If Not PrintMultiLineText(g, GetDataValueByDataName(fd.Name), f, b, x + LabelColumnWidth, y) Then

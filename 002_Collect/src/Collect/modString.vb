@@ -63,9 +63,9 @@ Module modString
             If Asc(Mid(asIn, i, 1)) = 163 Then
                 lPound = 1
             Else
-                ' Letters, brackets, minus and dollar are dropped, while digits, commas and points
-                ' stay.
-                If InStr("-()$abcdefghijklmnopqrstuvwxyz", LCase(Mid(asIn, i, 1))) > 0 Then
+                ' Only digits and points stay: letters, brackets, minus, commas and currency signs
+                ' are dropped, so "$1,234.50" gives "1234.50".
+                If InStr("0123456789.", Mid(asIn, i, 1)) = 0 Then
                 Else
                     s = s & Mid(asIn, i, 1)
                 End If
