@@ -1,3 +1,6 @@
+' The program's state is shared module state, so the tests run one at a time.
+<Assembly: CollectionBehavior(CollectionBehavior.CollectionPerAssembly)>
+
 ' Start of Collect: PASSWORD.def parsed by modMain into fields, lookups and report menus, and the
 ' parser rules the other jobs rest on.
 Public Class ModMainTests
@@ -7,6 +10,7 @@ Public Class ModMainTests
         aReportDefinitions = New ArrayList
         aSetupReportDefinitions = New ArrayList
         CollectionType = "PASSWORD"
+        CurrentDatabasePath = AddBackSlash(StripBackSlash(PathName(Application.ExecutablePath)))
     End Sub
 
     ' Writes a definition beside the executable under another collection type and parses it.

@@ -1,0 +1,156 @@
+Imports System.Reflection
+
+' The record, navigation, find and index jobs, driven through the main window's own toolbar on a
+' database in a folder of its own.
+Public Class MainFormTests
+    Implements IDisposable
+
+    Private ReadOnly MainForm As frmMain2
+    Private ReadOnly DataFolder As String
+
+    Public Sub New()
+        DataFolder = Path.Combine(Path.GetTempPath(), "CollectTests" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path.Combine(DataFolder, "images"))
+        CurrentDatabasePath = DataFolder & "\"
+        CollectionType = "PASSWORD"
+        aFieldDefinitions = New ArrayList
+        aReportDefinitions = New ArrayList
+        aSetupReportDefinitions = New ArrayList
+        aSelectedValues = New ArrayList
+        aBitmap = New ArrayList
+        FindDataname = ""
+        FindDatavalue = ""
+        TrialExpired = False
+        InputCollectionFormat(CollectionType)
+
+        ' As modMain.main builds the main window.
+        MainForm = New frmMain2
+        BuildReportMenus(MainForm)
+        MainForm.BuildControls()
+        MainForm.InitialLoad()
+        MainForm.AlignControls()
+        MainForm.ShowCurrentPage()
+        MainForm.Show()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        FindDataname = ""
+        FindDatavalue = ""
+        MainForm.Dispose()
+        Directory.Delete(DataFolder, True)
+    End Sub
+
+    Private Sub Click(ByVal asTag As String)
+        For Each button As ToolBarButton In MainForm.ToolBar1.Buttons
+            If CStr(button.Tag) = asTag Then
+                GetType(frmMain2).GetMethod("ToolBar1_ButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance) _
+                    .Invoke(MainForm, New Object() {MainForm.ToolBar1, New ToolBarButtonClickEventArgs(button)})
+                Return
+            End If
+        Next
+        Throw New ArgumentException(asTag)
+    End Sub
+
+    Private Function Box(ByVal asName As String) As Control
+        Return MainForm.pnlWork.Controls(asName)
+    End Function
+
+    Private Sub AddItem(ByVal asSite As String, ByVal asUser As String, ByVal asFee As String)
+        Click("add")
+        Box("txt0").Text = asSite
+        Box("txt2").Text = asUser
+        Box("txt8").Text = asFee
+        Click("save")
+    End Sub
+
+    Private Function DataFile() As String
+        Return File.ReadAllText(Path.Combine(DataFolder, "PASSWORDdata.txt"))
+    End Function
+
+    Private Function IndexLines() As String()
+        Return File.ReadAllLines(Path.Combine(DataFolder, "PASSWORDindex.txt"))
+    End Function
+
+    <Fact>
+    Public Sub AddCopyAndCancelKeepTheRecordsAndTheIndex()
+        AddItem("alpha", "alice", "$1,234.50")
+        AddItem("beta", "bob", "$7.00")
+        Assert.Equal(2, MainForm.lstItem.Items.Count)
+        Assert.Contains("Site=alpha" & vbCrLf, DataFile())
+        Assert.Contains("User_Name=bob", DataFile())
+        Assert.Equal(New String() {"alpha", "beta"}, IndexLines())
+
+        ' The fee is read back whole, so a reloaded record keeps its value.
+        MainForm.lstItem.SelectedItem = "alpha"
+        Assert.Equal("alice", Box("txt2").Text)
+        Assert.Equal(1234.5, Val(StripAlpha(Box("txt8").Text)))
+
+        ' A copy is a new item beside the original.
+        Click("copy")
+        Box("txt0").Text = "gamma"
+        Click("save")
+        Assert.Equal(New String() {"alpha", "beta", "gamma"}, MainForm.lstItem.Items.Cast(Of String)().ToArray())
+        Assert.Contains("Site=alpha" & vbCrLf, DataFile())
+
+        ' A cancelled edit shows the stored values again and changes nothing.
+        MainForm.lstItem.SelectedItem = "beta"
+        Click("edit")
+        Box("txt2").Text = "mallory"
+        Click("cancel")
+        Assert.Equal("bob", Box("txt2").Text)
+        Click("edit")
+        Click("save")
+        Assert.DoesNotContain("mallory", DataFile())
+        Assert.Equal(3, IndexLines().Length)
+    End Sub
+
+    <Fact>
+    Public Sub EditRenamesAndTheToolbarMovesThroughTheList()
+        AddItem("alpha", "alice", "")
+        AddItem("beta", "bob", "")
+        AddItem("delta", "dave", "")
+
+        MainForm.lstItem.SelectedItem = "beta"
+        Click("edit")
+        Box("txt0").Text = "charlie"
+        Box("txt2").Text = "carol"
+        Click("save")
+        Assert.Equal(New String() {"alpha", "charlie", "delta"}, MainForm.lstItem.Items.Cast(Of String)().ToArray())
+        Assert.DoesNotContain("Site=beta", DataFile())
+        Assert.Contains("charlie", IndexLines())
+
+        Click("first")
+        Assert.Equal("alice", Box("txt2").Text)
+        Click("next")
+        Assert.Equal("carol", Box("txt2").Text)
+        Click("last")
+        Assert.Equal("dave", Box("txt2").Text)
+        Click("prev")
+        Assert.Equal("charlie", Box("txt0").Text)
+    End Sub
+
+    <Fact>
+    Public Sub ASearchFiltersTheListAndEachFoundItemShowsItself()
+        AddItem("alpha", "bob", "")
+        AddItem("beta", "ann", "")
+        AddItem("gamma", "bill", "")
+
+        FindDataname = "User_Name"
+        FindDatavalue = "b*"
+        MainForm.LoadData()
+        Assert.Equal(New String() {"alpha", "gamma"}, MainForm.lstItem.Items.Cast(Of String)().ToArray())
+        MainForm.lstItem.SelectedItem = "gamma"
+        Assert.Equal("bill", Box("txt2").Text)
+
+        ' Find anything matches the value in any field.
+        FindDataname = "*"
+        FindDatavalue = "ann"
+        MainForm.LoadData()
+        Assert.Equal(New String() {"beta"}, MainForm.lstItem.Items.Cast(Of String)().ToArray())
+
+        ' The index is rebuilt from every record, whatever the search.
+        MainForm.BuildIndexFile()
+        Assert.Equal(New String() {"alpha", "beta", "gamma"}, IndexLines())
+    End Sub
+
+End Class
