@@ -436,6 +436,12 @@ Partial Public Class frmMain2
 
         Next
 
+        ' The buttons beside the fields take the size of their images, which the layout spaces 17
+        ' pixels apart.
+        For Each lcButton As Control In pnlWork.Controls
+            If LCase(Mid(lcButton.Name, 1, 3)) = "btn" Then lcButton.Size = ImageList1.ImageSize
+        Next
+
     End Sub
 
 

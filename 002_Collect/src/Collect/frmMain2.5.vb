@@ -803,6 +803,12 @@ Partial Public Class frmMain2
             End If
         End If
 
+        ' The lookup lists are read again from the current database's files, which Open Database,
+        ' Restore and Start over change.
+        For Each oLookupField As FieldDefinition In aFieldDefinitions
+            If oLookupField.Lookup Then RepopulateCombo(oLookupField.Name, False)
+        Next
+
         If lstItem.Items.Count > 0 Then
             ' Selects the first entry so DrawPage has a record to show.
             lstItem.SetSelected(0, True)

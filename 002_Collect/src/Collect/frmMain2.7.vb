@@ -743,8 +743,8 @@ nextchar:
             Case "cancel"
                 mode = "select"
                 StatusBarPanel3.Text = UCase(mode)
-                EnableDisableFormControls()
                 DrawPage()
+                EnableDisableFormControls()
         End Select
     End Sub
 
