@@ -11,7 +11,7 @@ Public Class frmAbout
 
     Private Sub lnkURL_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkURL.LinkClicked
         ' Goto company web site.
-        System.Diagnostics.Process.Start("http://www.pelvetro.example")
+        OpenWithShell("http://www.pelvetro.example")
     End Sub
 
 	Private Sub frmAbout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

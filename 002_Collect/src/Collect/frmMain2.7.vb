@@ -599,7 +599,7 @@ nextchar:
         Dim lcDefFileName As String = StripBackSlash(PathName(Application.ExecutablePath))
         ' The definition file sits beside the executable and is named after CollectionType.
         lcDefFileName = lcDefFileName & "\" & CollectionType & ".def"
-        System.Diagnostics.Process.Start("notepad.exe", lcDefFileName)
+        System.Diagnostics.Process.Start("notepad.exe", """" & lcDefFileName & """")
     End Sub
 
     Private Sub AddItem()

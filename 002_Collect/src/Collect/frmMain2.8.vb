@@ -231,7 +231,7 @@ Partial Public Class frmMain2
 #Region "Menu-specific methods"
 
 	Private Sub mnuUpgrade_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUpgrade.Click
-		Process.Start("http://www.upgrades.example/upgrade/" & CollectionType & ".html")
+		OpenWithShell("http://www.upgrades.example/upgrade/" & CollectionType & ".html")
 	End Sub
 
 

@@ -35,7 +35,6 @@ Public Class frmNag
             ' After a rejected number the placeholder is restored, so the next Continue closes the
             ' form without another message.
             txtLicense.Text = "(Enter license)"
-            Me.DialogResult = DialogResult.None
         End If
     End Sub
 
@@ -149,11 +148,11 @@ Public Class frmNag
     End Sub
 
     Private Sub LoadPayPal()
-        System.Diagnostics.Process.Start("http://www.paypal.com")
+        OpenWithShell("http://www.paypal.com")
     End Sub
 
     Private Sub LoadCC()
-        System.Diagnostics.Process.Start("http://www.northwind.example")
+        OpenWithShell("http://www.northwind.example")
     End Sub
 
     Private Sub picCC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picCC.Click

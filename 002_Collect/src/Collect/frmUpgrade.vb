@@ -32,7 +32,7 @@ Public Class frmUpgrade
   End Sub
 
   Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
-    System.Diagnostics.Process.Start("http://www.upgrades.example/upgrade/" & CollectionType & ".html")
+    OpenWithShell("http://www.upgrades.example/upgrade/" & CollectionType & ".html")
   End Sub
 End Class
 End Namespace

@@ -82,5 +82,19 @@ Module modCommon
 
     End Function
 
+    ''' <summary>
+    ''' Opens a document or web address with the shell's default program. Where the runtime cannot
+    ''' (Mono on Linux), it is handed to xdg-open, the desktop's opener.
+    ''' </summary>
+    Public Sub OpenWithShell(ByVal asTarget As String)
+
+        Try
+            Process.Start(asTarget)
+        Catch ex As System.ComponentModel.Win32Exception
+            Process.Start("xdg-open", """" & asTarget & """")
+        End Try
+
+    End Sub
+
 End Module
 End Namespace

@@ -19,7 +19,7 @@ Module modHelp
             MsgBox("Missing help file '" & sTemplateFile & "'.", MsgBoxStyle.OkOnly, "Info")
         Else
             ParseHelpFile(sTemplateFile, sHelpFile)
-            Process.Start(sHelpFile)
+            OpenWithShell(sHelpFile)
         End If
 
     End Sub
