@@ -130,6 +130,22 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub AfterSetupItemsTheItemStillShowsItsLookupValue()
+        File.WriteAllLines(Path.Combine(DataFolder, "Category.txt"), New String() {"Bank", "Mail"})
+        MainForm.RepopulateCombo("Category", False)
+        Click("add")
+        Box("txt0").Text = "alpha"
+        Box("cbo1").Text = "Bank"
+        Click("save")
+
+        ' As Setup Items does when its list dialog closes.
+        File.AppendAllText(Path.Combine(DataFolder, "Category.txt"), "Shop" & vbCrLf)
+        MainForm.RepopulateCombo("Category", True)
+        Assert.Equal("Bank", Box("cbo1").Text)
+        Assert.Contains("Shop", CType(Box("cbo1"), ComboBox).Items.Cast(Of String)())
+    End Sub
+
+    <Fact>
     Public Sub ASearchFiltersTheListAndEachFoundItemShowsItself()
         AddItem("alpha", "bob", "")
         AddItem("beta", "ann", "")

@@ -97,7 +97,9 @@ Partial Public Class frmMain2
             End If
         Next
 
+        ' The page shows the record again, its value now picked from the reloaded list.
         If abRedrawPage Then
+            DrawPage()
         End If
 
     End Sub
