@@ -100,6 +100,7 @@ Partial Public Class frmMain2
         ' The page shows the record again, its value now picked from the reloaded list.
         If abRedrawPage Then
             DrawPage()
+            EnableDisableFormControls()
         End If
 
     End Sub
