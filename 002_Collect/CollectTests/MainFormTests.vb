@@ -169,4 +169,44 @@ Public Class MainFormTests
         Assert.Equal(New String() {"alpha", "beta", "gamma"}, IndexLines())
     End Sub
 
+    <Fact>
+    Public Sub OpenDatabaseSwitchesFoldersWithTheirPicturesAndLookupLists()
+        AddItem("alpha", "alice", "")
+        Dim second As String = Path.Combine(DataFolder, "second")
+        Directory.CreateDirectory(second)
+        File.WriteAllLines(Path.Combine(second, "Category.txt"), New String() {"Travel"})
+        aDatabaseDefinitions = New ArrayList
+        For Each db As String() In New String()() {New String() {"First", DataFolder & "\"}, New String() {"Second", second & "\"}}
+            Dim def As New DatabaseDefinition
+            def.Name = db(0)
+            def.Path = db(1)
+            aDatabaseDefinitions.Add(def)
+        Next
+
+        Dim openForm As New frmOpenDB
+        openForm.oMainForm2 = MainForm
+        openForm.Show()
+        openForm.lstItem.SelectedItem = "Second"
+        openForm.btnOpen.PerformClick()
+
+        Assert.Equal("Second", CurrentDatabaseName)
+        Assert.True(Directory.Exists(Path.Combine(second, "images")))
+        Assert.Equal(0, MainForm.lstItem.Items.Count)
+        Assert.Contains("Travel", CType(Box("cbo1"), ComboBox).Items.Cast(Of String)())
+    End Sub
+
+    <Fact>
+    Public Sub TheWindowSizeIsRememberedBetweenRuns()
+        MainForm.WindowState = FormWindowState.Normal
+        MainForm.Size = New Drawing.Size(700, 500)
+        MainForm.Close()
+
+        Dim nextRun As New frmMain2
+        nextRun.BuildControls()
+        nextRun.InitialLoad()
+        nextRun.Show()
+        Assert.Equal(New Drawing.Size(700, 500), nextRun.Size)
+        nextRun.Dispose()
+    End Sub
+
 End Class
