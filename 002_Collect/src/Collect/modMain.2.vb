@@ -7,6 +7,10 @@ Namespace Collect
 Partial Module modMain
 
 #Region "Common Variables"
+  ''' <summary>
+  ''' ItemName, PluralItemName, AppName, VersionNumber and CollectionType fill the help template
+  ''' placeholders.
+  ''' </summary>
   Public CollectionType As String = "PASSWORD"
   Public AppName As String = "Dormelix Password Database"
   Public gsSoftwareCost As String = "10"

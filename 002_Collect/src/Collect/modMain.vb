@@ -4,15 +4,8 @@ Option Explicit On
 Namespace Collect
 Partial Module modMain
 	
-	''' <summary>
-	''' ItemName, PluralItemName, AppName, VersionNumber and CollectionType fill the help template
-	''' placeholders.
-	''' </summary>
-	
 	Public PluralItemNames As String
 	Public ItemNames As String
-	
-	
 	
 	''' <summary>
 	''' These paths are built from the executable's folder when the module initialises.
@@ -27,7 +20,6 @@ Partial Module modMain
 	
 	Public aTemplateDefinitions As ArrayList
     Public aSpecialFieldSorts As ArrayList
-
 	
 	''' <summary>
 	''' Style 16 shows the critical-stop icon. asMsg is appended after a blank line.
