@@ -51,7 +51,11 @@ Public Class frmViewInfo
                         frmAlert.ShowDialog()
                         Exit Sub
                     Else
-                        Diagnostics.Process.Start(webPage)      'Open WebPage for selected Application
+                        Try
+                            Diagnostics.Process.Start(webPage)      'Open WebPage for selected Application
+                        Catch ex As ComponentModel.Win32Exception
+                            Diagnostics.Process.Start("xdg-open", """" & webPage & """")    'Mono can not open a URL: the desktop's opener does
+                        End Try
 
                         gvActionType = "View"
                         gvID = CInt(selectedRow.Cells(0).Value.ToString)        'ID is embedded NOT DISPLAYED - assigned to VarModule, so can be accessed by all forms
