@@ -1,3 +1,5 @@
+using System;
+using System.Security.Cryptography;
 using System.ServiceModel;
 using Password.Behaviours;
 using System.ServiceModel.Dispatcher;
@@ -15,16 +17,26 @@ namespace Password
         [OperationBehavior()]
         public string GeneratePassword()
         {
-            // Placeholder text; no password is generated yet.
-            return "You called GeneratePassword()";
+            // Nine characters, like the suite's Password Generator window.
+            return GeneratePassword(9);
         }
 
         [MyOperationBehavior]
         [OperationBehavior()]
         public string GeneratePassword(int length)
         {
-            // The length argument is ignored.
-            return "You called GeneratePassword(int length) overload";
+            const string characters = "ABCDEFGHIJKLMNOPQRSTUVWXYZabcdefghijklmnopqrstuvwxyz1234567890";
+            var password = new char[length];
+            var randomBytes = new byte[4];
+            using (RandomNumberGenerator rng = RandomNumberGenerator.Create())
+            {
+                for (int iteration = 0; iteration < length; iteration++)
+                {
+                    rng.GetBytes(randomBytes);
+                    password[iteration] = characters[(int)(BitConverter.ToUInt32(randomBytes, 0) % 62u)];
+                }
+            }
+            return new string(password);
         }
     }
 }
