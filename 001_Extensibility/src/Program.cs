@@ -27,9 +27,9 @@ namespace Extensibility
                     // host listens.
                     var channel = factory.CreateChannel(endpoint.Address);
 
-                    channel.GeneratePassword();
+                    Console.WriteLine(channel.GeneratePassword());
 
-                    channel.GeneratePassword(1500);
+                    Console.WriteLine(channel.GeneratePassword(1500));
 
                     factory.Close();
                 }
