@@ -199,7 +199,7 @@ internal sealed class _SmallBasicProgram
         box6a = Microsoft.SmallBasic.Library.Controls.AddTextBox(290, 125);
         Microsoft.SmallBasic.Library.Controls.SetSize(box6a, 200, 25);
         box8a = Microsoft.SmallBasic.Library.Controls.AddTextBox(290, 175);
-        Microsoft.SmallBasic.Library.Controls.SetSize(box8a, 290, 25);
+        Microsoft.SmallBasic.Library.Controls.SetSize(box8a, 200, 25);
         box10a = Microsoft.SmallBasic.Library.Controls.AddTextBox(290, 225);
         Microsoft.SmallBasic.Library.Controls.SetSize(box10a, 200, 25);
         box4na = Microsoft.SmallBasic.Library.Controls.AddTextBox(290, 275);
@@ -1268,10 +1268,11 @@ internal sealed class _SmallBasicProgram
             Microsoft.SmallBasic.Library.Controls.SetTextBoxText(box8a, aa1 + aa2 + aa3 + aa4 + aa5 + aa6 + aa7 + aa8);
             Microsoft.SmallBasic.Library.Controls.SetTextBoxText(box10a, aa1 + aa2 + aa3 + aa4 + aa5 + aa6 + aa7 + aa8 + aa9 + aa10);
             // The mixed boxes take their operands in the same prefix order, from nana1 onward.
-            Microsoft.SmallBasic.Library.Controls.SetTextBoxText(box4na, nana1 + nana2 + nana3 + nana4);
-            Microsoft.SmallBasic.Library.Controls.SetTextBoxText(box6na, nana1 + nana2 + nana3 + nana4 + nana5 + nana6);
-            Microsoft.SmallBasic.Library.Controls.SetTextBoxText(box8na, nana1 + nana2 + nana3 + nana4 + nana5 + nana6 + nana7 + nana8);
-            Microsoft.SmallBasic.Library.Controls.SetTextBoxText(box10na, nana1 + nana2 + nana3 + nana4 + nana5 + nana6 + nana7 + nana8 + nana9 + nana10);
+            // Digits are numbers, which Primitive + would add, so these are joined as text.
+            Microsoft.SmallBasic.Library.Controls.SetTextBoxText(box4na, string.Concat(nana1, nana2, nana3, nana4));
+            Microsoft.SmallBasic.Library.Controls.SetTextBoxText(box6na, string.Concat(nana1, nana2, nana3, nana4, nana5, nana6));
+            Microsoft.SmallBasic.Library.Controls.SetTextBoxText(box8na, string.Concat(nana1, nana2, nana3, nana4, nana5, nana6, nana7, nana8));
+            Microsoft.SmallBasic.Library.Controls.SetTextBoxText(box10na, string.Concat(nana1, nana2, nana3, nana4, nana5, nana6, nana7, nana8, nana9, nana10));
             // Pause is checked only after all nine boxes are written, so the frozen values are the
             // complete set from this pass.
             if (Primitive.ConvertToBoolean(p == click))
