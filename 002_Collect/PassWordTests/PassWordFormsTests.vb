@@ -92,6 +92,17 @@ Public Class PassWordFormsTests
         Fill(site, user, pass, url)
     End Sub
 
+    Private Shared Sub CreateTwoEntries(ByVal firstURL As String)
+        CreateDatabase()
+        AddEntry("Example", "alice", "s3cret", firstURL)
+        AddEntry("Site2", "bob", "pw2", "https://example.org/")
+    End Sub
+
+    Private Shared Sub ClickNotes()
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance) _
+            .Invoke(Forms.frmInfoADE.rtbNotes, New Object() {EventArgs.Empty})
+    End Sub
+
     ' Clicks a row of the grid that View Data or Open Site shows (-1: the column headers).
     Private Shared Sub ClickRow(ByVal row As Integer)
         GetType(frmViewInfo).GetMethod("dgvPWInfo_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance) _
@@ -144,9 +155,7 @@ Public Class PassWordFormsTests
 
     <Fact>
     Public Sub ViewDataListsTheEntriesAndOpensTheOneClickedLocked()
-        CreateDatabase()
-        AddEntry("Example", "alice", "s3cret", "https://example.com/")
-        AddEntry("Site2", "bob", "pw2", "https://example.org/")
+        CreateTwoEntries("https://example.com/")
         Forms.frmStart.btnViewData.PerformClick()
         Dim grid = Forms.frmViewInfo.dgvPWInfo
         Assert.Equal({"Example", "Site2"}, {CStr(grid.Rows(0).Cells(1).Value), CStr(grid.Rows(1).Cells(1).Value)})
@@ -160,16 +169,14 @@ Public Class PassWordFormsTests
             Assert.Equal({"Site2", "bob", "pw2", "https://example.org/"}, {.tbWebSite.Text, .tbUserName.Text, .tbPassword.Text, .tbSiteURL.Text})
             Assert.True(.tbPassword.ReadOnly)
             Assert.True(.btnEdit.Visible And .btnDelete.Visible)
-            GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(.rtbNotes, New Object() {EventArgs.Empty})
         End With
+        ClickNotes()
         Assert.Equal({"6", "7", "8"}, Alerts)
     End Sub
 
     <Fact>
     Public Sub EditChecksTheFieldsAndSavesTheChangedEntry()
-        CreateDatabase()
-        AddEntry("Example", "alice", "s3cret", "https://example.com/")
-        AddEntry("Site2", "bob", "pw2", "https://example.org/")
+        CreateTwoEntries("https://example.com/")
         Forms.frmStart.btnViewData.PerformClick()
         ClickRow(0)
         With Forms.frmInfoADE
@@ -187,9 +194,7 @@ Public Class PassWordFormsTests
 
     <Fact>
     Public Sub DeleteRemovesTheEntryOnlyWhenAnsweredYes()
-        CreateDatabase()
-        AddEntry("Example", "alice", "s3cret", "https://example.com/")
-        AddEntry("Site2", "bob", "pw2", "https://example.org/")
+        CreateTwoEntries("https://example.com/")
         Answers.Enqueue("NO")
         Answers.Enqueue("YES")
         Forms.frmStart.btnViewData.PerformClick()
@@ -203,9 +208,7 @@ Public Class PassWordFormsTests
 
     <Fact>
     Public Sub OpenSiteHandsTheURLToTheShellAndShowsTheEntryViewOnly()
-        CreateDatabase()
-        AddEntry("Example", "alice", "s3cret", "No Entry")
-        AddEntry("Site2", "bob", "pw2", "https://example.org/")
+        CreateTwoEntries("No Entry")
         Forms.frmStart.btnOpenSite.PerformClick()
         ClickRow(0)
         Assert.Equal({"5"}, Alerts)
@@ -216,8 +219,8 @@ Public Class PassWordFormsTests
         With Forms.frmInfoADE
             Assert.Equal("bob", .tbUserName.Text)
             Assert.False(.btnEdit.Visible Or .btnDelete.Visible)
-            GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(.rtbNotes, New Object() {EventArgs.Empty})
         End With
+        ClickNotes()
         Assert.Equal({"5", "9"}, Alerts)
     End Sub
 
