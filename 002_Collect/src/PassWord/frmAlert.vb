@@ -2,9 +2,6 @@ Namespace PassWord
 Public Class frmAlert
     'Show the message for the alert the caller set in gvalertType
     Private Sub frmAlert_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        btnOK.Visible = True
-        btnYes.Visible = False
-        btnNo.Visible = False
         Select Case gvalertType
             Case "1"
                 lblAlert.Text = "Enter the Web Site Name"
@@ -29,11 +26,10 @@ Public Class frmAlert
             Case "11"
                 lblAlert.Text = "The Site URL is empty" & vbCrLf & "Do you want to enter it?"
         End Select
-        If gvalertType = "10" Or gvalertType = "11" Then     'Questions: answer YES or NO
-            btnOK.Visible = False
-            btnYes.Visible = True
-            btnNo.Visible = True
-        End If
+        Dim question As Boolean = (gvalertType = "10" Or gvalertType = "11")     'Questions: answer YES or NO
+        btnOK.Visible = Not question
+        btnYes.Visible = question
+        btnNo.Visible = question
     End Sub
 
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
