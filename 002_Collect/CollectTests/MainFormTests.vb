@@ -167,6 +167,16 @@ Public Class MainFormTests
         ' The index is rebuilt from every record, whatever the search.
         MainForm.BuildIndexFile()
         Assert.Equal(New String() {"alpha", "beta", "gamma"}, IndexLines())
+
+        ' Tools > Rebuild index mends a damaged index, and the list shows it at once.
+        FindDataname = ""
+        File.WriteAllLines(Path.Combine(DataFolder, "PASSWORDindex.txt"), New String() {"Bogus Entry", "beta"})
+        MainForm.LoadData()
+        Using closer As New Timer With {.Interval = 50, .Enabled = True}
+            AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+            MainForm.mnuRebuildIndex.PerformClick()
+        End Using
+        Assert.Equal(New String() {"alpha", "beta", "gamma"}, MainForm.lstItem.Items.Cast(Of String)().ToArray())
     End Sub
 
     <Fact>

@@ -31,13 +31,23 @@ Public Class SettingsAndHelpTests
     Public Sub HelpFillsThePlaceholdersOfTheTemplate()
         ItemName = "password"
         PluralItemName = "passwords"
+        File.Delete("opened.log")
         ShowHelp()
 
-        Dim page As String = File.ReadAllText(StripBackSlash(PathName(Application.ExecutablePath)) & "/PASSWORDreadme.htm")
+        Dim pagePath As String = Path.Combine(PathName(Application.ExecutablePath), "PASSWORDreadme.htm")
+        Dim page As String = File.ReadAllText(pagePath)
         Assert.Contains("Dormelix Password Database 2.0.08", page)
         Assert.Contains("enter a password", page)
         Assert.Contains("your passwords", page)
         Assert.DoesNotContain("#", page)
+
+        ' The opener, another program, is handed the page by the path this system names it with.
+        Dim handedOver As String = "xdg-open: " & pagePath
+        For tries As Integer = 1 To 50
+            If File.Exists("opened.log") AndAlso File.ReadAllLines("opened.log").Contains(handedOver) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Contains(handedOver, File.ReadAllLines("opened.log"))
     End Sub
 
 End Class

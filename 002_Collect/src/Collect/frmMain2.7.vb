@@ -493,6 +493,7 @@ nextchar:
 
     Private Sub mnuRebuildIndex_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRebuildIndex.Click
         BuildIndexFile()
+        LoadData()
         MsgBox("Rebuild index complete.", MsgBoxStyle.OKOnly, "Info")
     End Sub
 
@@ -598,7 +599,7 @@ nextchar:
     Private Sub mnuEditDefFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditDefFile.Click
         Dim lcDefFileName As String = StripBackSlash(PathName(Application.ExecutablePath))
         ' The definition file sits beside the executable and is named after CollectionType.
-        lcDefFileName = lcDefFileName & "\" & CollectionType & ".def"
+        lcDefFileName = lcDefFileName & System.IO.Path.DirectorySeparatorChar & CollectionType & ".def"
         System.Diagnostics.Process.Start("notepad.exe", """" & lcDefFileName & """")
     End Sub
 

@@ -91,6 +91,8 @@ Module modCommon
         Try
             Process.Start(asTarget)
         Catch ex As System.ComponentModel.Win32Exception
+            ' A local path is handed over with the system's separator; web addresses as they are.
+            If Not asTarget.Contains("://") Then asTarget = asTarget.Replace("\"c, System.IO.Path.DirectorySeparatorChar)
             Process.Start("xdg-open", """" & asTarget & """")
         End Try
 
