@@ -103,6 +103,14 @@ Public Class PassWordFormsTests
             .Invoke(Forms.frmInfoADE.rtbNotes, New Object() {EventArgs.Empty})
     End Sub
 
+    ' Types into the notes as the keyboard does, one character message a key.
+    Private Shared Sub TypeNotes(ByVal keys As String)
+        For Each key As Char In keys
+            GetType(RichTextBox).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Forms.frmInfoADE.rtbNotes,
+                New Object() {Message.Create(Forms.frmInfoADE.rtbNotes.Handle, &H102, New IntPtr(AscW(key)), IntPtr.Zero)})
+        Next
+    End Sub
+
     ' Clicks a row of the grid that View Data or Open Site shows (-1: the column headers).
     Private Shared Sub ClickRow(ByVal row As Integer)
         GetType(frmViewInfo).GetMethod("dgvPWInfo_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance) _
@@ -227,6 +235,15 @@ Public Class PassWordFormsTests
     <Fact>
     Public Sub NotesStopAtSixLinesWithTheNotesFullAlert()
         CreateDatabase()
+        Forms.frmStart.btnAdd.PerformClick()
+        ' Typed in one go, letters break into lines of 50 until the notes hold 300 characters.
+        TypeNotes(New String("x"c, 300))
+        Assert.True(Forms.frmInfoADE.rtbNotes.ReadOnly)
+        Assert.Equal({50, 50, 50, 50, 50, 44}, Forms.frmInfoADE.rtbNotes.Lines.Select(Function(l) l.Length))
+        Assert.Equal({"4"}, Alerts)
+        Forms.frmInfoADE.btnBack.PerformClick()
+        Alerts.Clear()
+
         Forms.frmStart.btnAdd.PerformClick()
         Forms.frmInfoADE.rtbNotes.Text = "1" & vbLf & "2" & vbLf & "3" & vbLf & "4" & vbLf & "5" & vbLf & "6"
         Assert.False(Forms.frmInfoADE.rtbNotes.ReadOnly)

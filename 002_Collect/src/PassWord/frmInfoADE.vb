@@ -51,10 +51,10 @@ Public Class frmInfoADE
 
         If CurrentLineLength > MaxLineLength Then
             Dim InsertPosition As Integer = LineStart + MaxLineLength
-            Text = Text.Insert(InsertPosition, vbLf)
             ' Adjust the position depending on where the line break was placed.
             CurrentPosition += If(InsertPosition < CurrentPosition, 1, 0)
-            rtbNotes.Text = Text
+            rtbNotes.Select(InsertPosition, 0)
+            rtbNotes.SelectedText = vbLf
             rtbNotes.SelectionStart = CurrentPosition
         End If
 
