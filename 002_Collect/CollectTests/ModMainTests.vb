@@ -138,4 +138,18 @@ Public Class ModMainTests
         Assert.Equal(1, aFieldDefinitions.Count)
     End Sub
 
+    <Fact>
+    Public Sub AStoredFieldTheDefinitionLacksIsWrittenBackAsItStands()
+        ParseDefinition("Site (varchar:20)" & vbCrLf & "Note (text)" & vbCrLf)
+        File.Delete(StripBackSlash(PathName(Application.ExecutablePath)) & "/PARSERTESTdata.txt")
+        Dim dr As New DataRecord
+        dr.Fields = New ArrayList From {"Site=alpha", "Old_Field=kept"}
+        DataFileInsert(dr)
+
+        DataFileOpenRead()
+        Assert.True(DataFileReadRecord(dr))
+        DataFileClose()
+        Assert.Equal({"Site=alpha", "Old_Field=kept"}, dr.Fields.Cast(Of String)())
+    End Sub
+
 End Class

@@ -251,6 +251,16 @@ Public Class PassWordFormsTests
         Assert.True(Forms.frmInfoADE.rtbNotes.ReadOnly)
         Assert.Equal(6, Forms.frmInfoADE.rtbNotes.Lines.Count)
         Assert.Equal({"4"}, Alerts)
+        Forms.frmInfoADE.btnBack.PerformClick()
+        Alerts.Clear()
+
+        ' A line break typed inside full notes is taken back, and the notes stay as they were.
+        Forms.frmStart.btnAdd.PerformClick()
+        Forms.frmInfoADE.rtbNotes.Text = "1" & vbLf & "2" & vbLf & "3" & vbLf & "4" & vbLf & "5" & vbLf & "6"
+        Forms.frmInfoADE.rtbNotes.SelectionStart = 1
+        TypeNotes(vbCr)
+        Assert.Equal("1" & vbLf & "2" & vbLf & "3" & vbLf & "4" & vbLf & "5" & vbLf & "6", Forms.frmInfoADE.rtbNotes.Text)
+        Assert.Equal({"4"}, Alerts)
     End Sub
 
 End Class

@@ -73,13 +73,13 @@ Public Class frmBackup
         SaveBackupPath(CurrentDatabaseName, txtPath.Text)
 
         ' Backup data.
-        Backup(StripBackSlash(PathName(CurrentDatabasePath)), StripBackSlash(txtPath.Text))
+        Dim bComplete As Boolean = Backup(StripBackSlash(PathName(CurrentDatabasePath)), StripBackSlash(txtPath.Text))
 
         ' Re-enable button.
         btnBackup.Enabled = True
 
-        ' Tell them backup is complete.
-        MsgBox("Backup complete.", 0, "Info")
+        ' Tell them backup is complete, when it is.
+        If bComplete Then MsgBox("Backup complete.", 0, "Info")
 
         ' Exit.
         Me.Close()
@@ -88,19 +88,20 @@ Public Class frmBackup
 
     ''' <summary>
     ''' Copies the data and index files first, then each lookup list, then every image named in the
-    ''' records. A failed copy that the user does not continue closes the form.
+    ''' records. A failed copy that the user does not continue closes the form. Returns False when
+    ''' the backup stopped before its end.
     ''' </summary>
-    Private Sub Backup(ByVal asFromPath As String, ByVal asToPath As String)
+    Private Function Backup(ByVal asFromPath As String, ByVal asToPath As String) As Boolean
         ' Backup the database.
 
         ' Copy the main files.
         If Not CopyFile(CollectionType & "data.txt", asFromPath, asToPath) Then
             Me.Close()
-            Exit Sub
+            Return False
         End If
         If Not CopyFile(CollectionType & "index.txt", asFromPath, asToPath) Then
             Me.Close()
-            Exit Sub
+            Return False
         End If
 
         ' Loop through lookup files,  and if lookup, copy it.
@@ -112,7 +113,7 @@ Public Class frmBackup
                 ' A lookup field keeps its list in a file named after the field.
                 If Not CopyFile(oTestFieldDefinition.Name & ".txt", asFromPath, asToPath) Then
                     Me.Close()
-                    Exit Sub
+                    Return False
                 End If
             End If
         Next
@@ -133,7 +134,7 @@ Public Class frmBackup
                 System.IO.Directory.CreateDirectory(sImagePathTo)
             Catch ex As Exception
                 ShowErrorMessage(ex)
-                Exit Sub
+                Return False
             End Try
 
         End If
@@ -193,7 +194,7 @@ Public Class frmBackup
                                         ' leaving.
                                         DataFileClose()
                                         Me.Close()
-                                        Exit Sub
+                                        Return False
                                     End If
                                 End If
                             End If
@@ -210,7 +211,8 @@ Public Class frmBackup
         ' Close file.
         DataFileClose()
 
-    End Sub
+        Return True
+    End Function
 
     Private Function CopyFile(ByVal asFile As String, ByVal asFromPath As String, ByVal asToPath As String) As Boolean
         ' Copy the specifed file to the specified path.

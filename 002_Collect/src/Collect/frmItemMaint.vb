@@ -103,9 +103,9 @@ Public Class frmItemMaint
                 Catch ex As Exception
                     ShowErrorMessage(ex)
                 End Try
-                ' Each file step has its own Try, so a failure is reported and the remaining steps
-                ' still run. The old file is moved to .bak before the .tmp file takes its name,
-                ' because File.Move fails when the destination exists.
+                ' Each file step has its own Try, so a failure is reported. The old file is moved to
+                ' .bak before the .tmp file takes its name, because File.Move fails when the
+                ' destination exists; if that last move fails, the .bak is kept.
                 Try
                     System.IO.File.Move(sLookupFile, sLookupOldBAK)
                 Catch ex As Exception
@@ -115,6 +115,8 @@ Public Class frmItemMaint
                     System.IO.File.Move(sLookupOut, sLookupFile)
                 Catch ex As Exception
                     ShowErrorMessage(ex)
+                    Me.Close()
+                    Exit Sub
                 End Try
                 Try
                     System.IO.File.Delete(sLookupOldBAK)

@@ -345,10 +345,10 @@ Partial Public Class frmMain2
                                     File.Copy(lsFileDefault, lsFileBase)
                                 Catch oEx
                                     ShowErrorMessage(oEx)
-                                    ' A failed copy ends the whole loop. This field's combo is
-                                    ' never added to the panel, and later fields get no controls
-                                    ' at all.
-                                    Exit For
+                                    ' A failed copy leaves the list unread, as RepopulateCombo
+                                    ' does, but the combo is still added and the later fields
+                                    ' still get their controls.
+                                    GoTo AddLookupCombo
                                 End Try
                             Else
                                 ' create the empty file
@@ -379,6 +379,7 @@ Partial Public Class frmMain2
                         FileClose(liFile)
                         fc = fc + 1
 
+AddLookupCombo:
                         AddHandler lcNewCombo.Leave, AddressOf ProcessComboChangesMade
                         AddHandler lcNewCombo.Enter, AddressOf ProcessEnterCombo
                         AddHandler lcNewCombo.KeyDown, AddressOf ProcessKeyDown

@@ -263,7 +263,7 @@ Partial Public Class frmMain2
 
     Private Sub ProcessKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
 
-        If e.Modifiers = Keys.ControlKey Then Exit Sub
+        If e.Modifiers = Keys.Control Then Exit Sub
 
         Select Case e.KeyCode
             Case Keys.Insert
@@ -380,7 +380,7 @@ Partial Public Class frmMain2
     End Sub
 
     Private Sub ProcessDateKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
-        If e.Modifiers = Keys.ControlKey Then Exit Sub
+        If e.Modifiers = Keys.Control Then Exit Sub
 
         Select Case e.KeyCode
             Case Keys.T, Keys.F2
@@ -478,9 +478,9 @@ Partial Public Class frmMain2
             .Title = "Select Image File"
             .RestoreDirectory = True
             .Filter = "Image files (*.jpg; *.bmp; *.gif; *.png)|*.jpg; *.jpeg; *.bmp; *.gif; *.png|All files (*.*)|*.*"
-            .ShowDialog()
 
-            If .FileName <> "" Then
+            ' A cancelled dialog changes nothing.
+            If .ShowDialog() = DialogResult.OK AndAlso .FileName <> "" Then
                 Dim oFieldImage As FieldImage
                 Dim iX As Integer
                 Dim sOldFilename, sTempFilename As String
@@ -650,7 +650,7 @@ Partial Public Class frmMain2
         ' Returns the picture to its 100x100 placeholder from the image list.
         oPic.Image = (imgList100by100.Images(0))
 
-        For iX = 0 To aBitmap.Count - 1
+        For iX = aBitmap.Count - 1 To 0 Step -1
             'remove any existing bitmap and dispose of it
             Try
                 oFieldImage = CType(aBitmap.Item(iX), FieldImage)
@@ -721,7 +721,11 @@ Partial Public Class frmMain2
         oTextBox = CType(GetControlByTypeAndNumber("txt", lFileNumber), TextBox)
         Dim frm As New frmZoomImage
 
-        frm.Text = lstItem.Items(lstItem.SelectedIndex) & " - " & oTextBox.Text
+        If lstItem.SelectedIndex <> -1 Then
+            frm.Text = lstItem.Items(lstItem.SelectedIndex) & " - " & oTextBox.Text
+        Else
+            frm.Text = oTextBox.Text
+        End If
         frm.Filename = oTextBox.Text
         frm.Top = Me.Top
         frm.Left = Me.Left

@@ -583,8 +583,8 @@ Partial Public Class frmMain2
 					SetChangesMade(False)
 
 					' A rename is saved as a delete by the name loaded with the page, then an
-					' insert. When the delete fails, nothing is inserted and the list is left
-					' alone.
+					' insert. When the delete fails, nothing is inserted, the list is left alone
+					' and the record stays in edit mode.
 					If (DataFileDelete(lvl1.Name, Me.LastName, True) = True) Then
 						DataFileInsert(dr)
 						'don't need to worry about a dependant lookup
@@ -600,6 +600,10 @@ Partial Public Class frmMain2
 								Exit For
 							End If
 						Next
+					Else
+						' Nothing was written, so the edits stay on the page to be saved again.
+						SetChangesMade(True)
+						Return False
 					End If
 				End If
 				Return True

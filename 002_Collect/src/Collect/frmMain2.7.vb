@@ -545,8 +545,8 @@ nextchar:
                 ' field is blanked, not left pointing at the old record's file.
                 Try
                     System.IO.File.Copy(lcExistingImagename, lcNewImagename)
-                    ' The textbox receives the full temp path, not just the file name.
-                    loTextBox.Text = lcNewImagename
+                    ' The textbox receives the temp file's name, relative to the images folder.
+                    loTextBox.Text = liImageNum & "tempimage.tmp"
                 Catch ex As Exception
                     loTextBox.Text = ""
                 End Try

@@ -88,8 +88,7 @@ Public Class frmMultiSelectLookup
         DataFilePath = StripBackSlash(PathName(CurrentDatabasePath)) & "\" & DataName & ".txt"
         DefaultFilePath = StripBackSlash(PathName(Application.ExecutablePath)) & "\" & DataName & ".default"
         ' When no list file exists, the .default file from the program folder is copied if there
-        ' is one. Otherwise an empty file is created and the method returns before reading,
-        ' leaving the list empty.
+        ' is one. Otherwise an empty file is created, and the list holds only the selected values.
         If Not File.Exists(DataFilePath) Then
             ' if no database file, see if there is a default file to copy to the database folder
             If File.Exists(DefaultFilePath) Then
@@ -107,7 +106,6 @@ Public Class frmMultiSelectLookup
                 fo = fo + 1
                 FileClose(FileHandle)
                 fc = fc + 1
-                Return
             End If
         End If
 

@@ -326,11 +326,13 @@ Public Class frmOpenDB
 
             If VB.LCase(VB.Trim(Def.Name)) = VB.LCase(VB.Trim(modMain.TempDatabaseName)) Then
                 MsgBox("Database '" + modMain.TempDatabaseName + "' already exists.", MsgBoxStyle.OkOnly, "Info")
+                oDatabaseMaintForm.Dispose()
                 Exit Sub
             End If
 
             If VB.LCase(VB.Trim(Def.Path)) = VB.LCase(VB.Trim(modMain.TempDatabasePath)) Then
                 MsgBox("Path '" + modMain.TempDatabasePath + "' is already used.", MsgBoxStyle.OkOnly, "Info")
+                oDatabaseMaintForm.Dispose()
                 Exit Sub
             End If
         Next

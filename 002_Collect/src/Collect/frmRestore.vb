@@ -60,31 +60,32 @@ Public Class frmRestore
         ' stops partway.
         SaveBackupPath(CurrentDatabaseName, txtPath.Text)
         '===============
-        Restore(StripBackSlash(txtPath.Text), StripBackSlash(PathName(CurrentDatabasePath)))
+        Dim bComplete As Boolean = Restore(StripBackSlash(txtPath.Text), StripBackSlash(PathName(CurrentDatabasePath)))
         '===============
         btnRestore.Enabled = True
 
         ' ofrmMain2 must be set before the restore button is clicked.
         ofrmMain2.LoadData()
 
-        MsgBox("Restore complete.", MsgBoxStyle.OKOnly, "Info")
+        ' A restore that stopped partway shows what it copied, but is not called complete.
+        If bComplete Then MsgBox("Restore complete.", MsgBoxStyle.OKOnly, "Info")
         Close()
     End Sub
 
     ''' <summary>
     ''' Copies in this order: data, index, each lookup field's list, then images. A file missing
     ''' from the backup is skipped. A copy error that CopyFile reports as False closes the form and
-    ''' stops here.
+    ''' stops here. Returns False when the restore stopped before its end.
     ''' </summary>
-    Private Sub Restore(ByVal asFromPath As String, ByVal asToPath As String)
+    Private Function Restore(ByVal asFromPath As String, ByVal asToPath As String) As Boolean
         If Not CopyFile(CollectionType & "data.txt", asFromPath, asToPath) Then
             Close()
-            Exit Sub
+            Return False
         End If
 
         If Not CopyFile(CollectionType & "index.txt", asFromPath, asToPath) Then
             Close()
-            Exit Sub
+            Return False
         End If
 
         Dim lDef As FieldDefinition
@@ -95,7 +96,7 @@ Public Class frmRestore
             If lDef.Lookup Then
                 If Not CopyFile(lDef.Name & ".txt", asFromPath, asToPath) Then
                     Close()
-                    Exit Sub
+                    Return False
                 End If
             End If
 
@@ -112,7 +113,7 @@ Public Class frmRestore
                 CreateDirectory(lsImageDesinationFolder)
             Catch ex As Exception
                 ShowErrorMessage(ex)
-                Exit Sub
+                Return False
             End Try
         End If
 
@@ -144,8 +145,9 @@ Public Class frmRestore
                                 ' An empty value means the record has no image for this field.
                                 If lsImagePath <> "" Then
                                     If Not CopyFile(lsImagePath, lsImageSourceFolder, lsImageDesinationFolder) Then
+                                        DataFileClose()
                                         Close()
-                                        Exit Sub
+                                        Return False
                                     End If
                                 End If
                             End If
@@ -157,7 +159,8 @@ Public Class frmRestore
         End While
 
         DataFileClose()
-    End Sub
+        Return True
+    End Function
 
     ''' <summary>
     ''' Returns True when the file was copied, overwriting any existing file, or when the source has

@@ -162,15 +162,18 @@ Public Class frmSetupLookup
 
         ' The filtered copy is complete before the data file is moved aside and the copy takes its
         ' place.
+        ' A failed move leaves the files and the list as they are, and the .bak keeps the data.
         Try
             System.IO.File.Move(sDataFile, sbakfile)
         Catch ex As Exception
             ShowErrorMessage(ex)
+            Exit Sub
         End Try
         Try
             System.IO.File.Move(sTempFile, sDataFile)
         Catch ex As Exception
             ShowErrorMessage(ex)
+            Exit Sub
         End Try
         Try
             System.IO.File.Delete(sbakfile)

@@ -102,15 +102,15 @@ Public Class frmZoomImage
 					iNewHeight = iWidth
 				End If
 				
-				' Each branch sets the width to the target and derives the height. For an 800x600
-				' image, the ratio is 1.333 and 353 wide gives 265 high.
+				' The longer side of the image gets the target and the other side follows the
+				' ratio. For an 800x600 image, the ratio is 1.333 and 353 wide gives 265 high.
 				If Me.Panel1.Height < Me.Panel1.Width Then
 					If lWidth >= lHeight Then
 						lWidth = iNewHeight
 						lHeight = lWidth / ldRatio
 					Else
-						lWidth = iNewHeight
-						lHeight = lWidth / ldRatio
+						lHeight = iNewHeight
+						lWidth = lHeight * ldRatio
 					End If
 				Else
 					' A zero ratio leaves the image's own dimensions.
@@ -126,6 +126,8 @@ Public Class frmZoomImage
 				Me.PictureBox1.Height = lHeight
 				' Stretch is set after sizing so the bitmap fills the computed box.
 				PictureBox1.SizeMode = PictureBoxSizeMode.StretchImage
+				' The bitmap of the previous drawing is let go.
+				If Not PictureBox1.Image Is Nothing Then PictureBox1.Image.Dispose()
 				PictureBox1.Image = oBitmap
 			Catch e As Exception
 				ShowErrorMessage(e)

@@ -97,8 +97,7 @@ Module modIO
         sMultiLineName = ""
         sComplete = ""
 
-        ' iFields counts field lines across every record read in this call, not only the one
-        ' returned.
+        ' iFields counts the field lines of the record being read. It starts again with each record.
         Do While Not EOF(hDataIn)
 
             sLine = LineInput(hDataIn)
@@ -163,6 +162,7 @@ Module modIO
                 bInRecord = False
                 If bFound Then Exit Do
                 aDR.Fields = New ArrayList ' Start a new record
+                iFields = 0
 
             ElseIf VB.Mid(LCase(sLine), 1, 6) = "<text:" Then
                 bInMultilineText = True
@@ -176,9 +176,9 @@ Module modIO
                 sComplete = sMultiLineName & "=" & sComplete
                 aDR.Fields.Add(sComplete)
                 If iFields = 1 Then
-                    iPos = InStr(sLine, "=")
+                    iPos = InStr(sComplete, "=")
                     If iPos > 0 Then
-                        aDR.Name = Trim(VB.Mid(sLine, iPos + 1))
+                        aDR.Name = Trim(VB.Mid(sComplete, iPos + 1))
                     End If
                 End If
                 bInMultilineText = False
@@ -187,8 +187,8 @@ Module modIO
             Else
 
                 If bInMultilineText Then
-                    ' Decoding multiline text
-                    If Trim(sLine) <> "" Then
+                    ' Decoding multiline text. Blank lines inside the block are kept.
+                    If Trim(sLine) <> "" Or sComplete <> "" Then
                         If sComplete <> "" Then sComplete = sComplete & vbCrLf
                         sComplete = sComplete & sLine
                     End If
@@ -470,6 +470,7 @@ Module modIO
 
             ' Check for the index value
             sAllImages = ""
+            sDelValue = ""
             For iPos1 = 0 To dr.Fields.Count - 1
                 i = InStr(CStr(dr.Fields.Item(iPos1)), "=")
                 If i > 0 Then
@@ -597,6 +598,9 @@ Module modIO
 
             End Try
         End If
+
+        ' With no index file there is no entry to remove.
+        If Not System.IO.File.Exists(sIndexPath) Then Return
 
         hCurrentInd = FreeFile()
         FileOpen(hCurrentInd, sIndexPath, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
@@ -872,7 +876,8 @@ Module modIO
 
                 bIsDate = False
                 bIsText = False
-                sType = fd.Type
+                ' A field that matches no definition is written as it stands.
+                sType = If(sFieldtype = "", "", fd.Type)
                 If sType = "date" Then
                     bIsDate = True
                 ElseIf sType = "text" Then
@@ -898,7 +903,8 @@ Module modIO
                     PrintLine(hDataOut, sField2)
                     PrintLine(hDataOut, "</text>")
                 Else
-                    PrintLine(hDataOut, aDR.Fields.Item(i)) ' A normal record
+                    ' A normal record keeps to one line, so a stray line break is dropped.
+                    PrintLine(hDataOut, Replace(Replace(aDR.Fields.Item(i), vbCr, ""), vbLf, ""))
                 End If
 
             Next i

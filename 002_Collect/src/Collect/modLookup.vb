@@ -174,6 +174,8 @@ Module modLookup
             File.Move(MyPath2Tmp, MyPath2)
         Catch ex As Exception
             ShowErrorMessage(ex)
+            ' The backup is then the only copy of the list, so it is kept.
+            Return
         End Try
 
         ' then remove backup file.

@@ -389,8 +389,9 @@ Partial Module modMain
       Filter = ""
       MustHaveFields = ""
       Title = ""
-      While Not EOF(fnum)
-        line = LineInput(fnum)
+      ' The end of the file ends an open report block as a blank line would.
+      While Not EOF(fnum) Or ReportOn
+        line = If(EOF(fnum), "", LineInput(fnum))
         line = Trim(line)
 
         '------------------------------------

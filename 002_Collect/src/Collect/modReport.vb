@@ -173,7 +173,7 @@ Module modReport
 				If aSortedFields.Count > 0 Then
 					For j = 0 To aSortedFields.Count - 1
 						sNeedField = LCase(aSortedFields.Item(j))
-						sValue = ""
+						sValue = Nothing
 						For k = 0 To DR.Fields.Count - 1
 							sField = DR.Fields.Item(k)
 							If LCase(Mid(sField, 1, Len(sNeedField) + 1)) = sNeedField & "=" Then
@@ -184,6 +184,8 @@ Module modReport
 								SortKey = SortKey & SortKeyValue(sValue, DR.Fields.Item(k))
 							End If
 						Next 
+						' A record without the field gets the piece of an empty value in its place.
+						If sValue Is Nothing Then SortKey = SortKey & SortKeyValue("", sNeedField & "=")
 					Next 
 				End If
 				If OK Then
@@ -448,6 +450,8 @@ Module modReport
 		PPD.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
 		PPD.WindowState = System.Windows.Forms.FormWindowState.Maximized
 		PPD.ShowDialog()
+		' The last page opened the data file again for another run.
+		Call DataFileClose()
 		
 		' These are cleared after the preview closes, so the selection does not carry into the
 		' next report.
@@ -893,9 +897,7 @@ GotIt:
 				
 				' Each listed value reopens the data file, so the search for the next value starts
 				' from the beginning of the file.
-				If EOF(hDataIn) Then
-					Call DataFileClose()
-				End If
+				Call DataFileClose()
 				
 				If maFD0.Count > 0 Then
 					FindDatavalue = maFD0.Item(0)
@@ -915,8 +917,8 @@ GotIt:
 			End If
 		Else
 			
-			' Without a value list, records print in file order until the end of the file.
-			If EOF(hDataIn) Then
+			' Without a value list, records print in file order until no record is left to read.
+			If DetailedDR.Fields.Count = 0 Then
 				ev.HasMorePages = False
 				page = 0
 				count = 0
@@ -1181,18 +1183,19 @@ GotIt:
 					sCarry = ""
 					Work = True
 					y = y + LineHeight
-					' When the page is full, the column moves right by 250. This x is a local
-					' copy, so the caller's x is unchanged.
+					' When the page is full, the column moves right by 250. The caller's x moves
+					' to the next column too, so the fields after this one follow the text.
 					If y > PageHeight - 120 Then
 						y = ColumnTopMargin
 						col = col + 1
 						x = x + (MaxColWidth - LabelColumnWidth)
+						modReport.x = modReport.x + MaxColWidth
 						If PageWidth - x < MaxColWidth Then
 							col = 1
 							x = LeftMargin
-							' The rest of the text, from the current character, is kept in
+							' The carried part of a word and the rest of the text are kept in
 							' TextToPrint for the next page, and False tells the caller to stop.
-							TextToPrint = Mid(asValue, i)
+							TextToPrint = sLine & Mid(asValue, i + 1)
 							PrintMultiLineText = False
 							Exit Function
 						End If

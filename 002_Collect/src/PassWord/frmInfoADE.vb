@@ -40,6 +40,7 @@ Public Class frmInfoADE
     Private Sub rtbNotes_TextChanged(sender As Object, e As EventArgs) Handles rtbNotes.TextChanged
         Dim MaxLineLength As Integer = 50 ' Adjust this according to your needs
         Dim CurrentPosition As Integer = rtbNotes.SelectionStart
+        Dim TypedPosition As Integer = CurrentPosition
 
         Dim Text As String = rtbNotes.Text
         Dim LineStart As Integer = Text.Substring(0, CurrentPosition).LastIndexOf(vbLf) + 1
@@ -60,7 +61,8 @@ Public Class frmInfoADE
 
         totCHR = rtbNotes.TextLength
         If (rtbNotes.Lines.Count > 6 Or totCHR = 300) Then
-            rtbNotes.Text = rtbNotes.Text.Remove(totCHR - 1, 1)
+            ' The character just typed is taken back, with any line break it brought.
+            rtbNotes.Text = Text.Remove(TypedPosition - 1, 1)
             rtbNotes.ReadOnly = True
             gvalertType = "4"
             Call frmAlert.ShowDialog()

@@ -30,6 +30,7 @@ Public Class frmMakeDB
 
                 'Establish the SQLite connection
                 conn.Open()
+                conn.Close()
 
             Catch ex As Exception
                 'System error message
