@@ -327,7 +327,7 @@ Public Class frmInfoADE
         tbSiteURL.ReadOnly = False
         tbSiteURL.TabStop = True
     End Sub
-    Private Sub frmInfoADE_KeyPress(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub frmInfoADE_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.F1 Then
             rtbNotes.ReadOnly = False
             rtbNotes.Select(rtbNotes.Text.Length, 0)

@@ -114,14 +114,14 @@ Public Class frmViewInfo
     Private Sub viewSearches()
         Dim strSQL As String                                    'SQL String
         Dim pid As Integer                                      'PwInfoADE ID
-        Dim pwInfo1 As String
-        Dim pwInfo2 As String
-        Dim pwInfo3 As String
-        Dim pwInfo4 As String
+        Dim siteName As String
+        Dim userName As String
+        Dim password As String
+        Dim siteURL As String
 
         'Loops and counts
         Dim i As Integer                                        'Loop Counter
-        Dim imah As Integer                                     'Number of blank rows to add
+        Dim blankRows As Integer                                'Number of blank rows to add
         Dim rowLines As Integer                                 'Number of DataGrid Entries
 
         'Create connection: Note the Quotes - Dispose of the connection object when done
@@ -143,13 +143,13 @@ Public Class frmViewInfo
                     While reader.Read()                             'While PwInfoADE Exists
                         'Get PwInfoADE Colum data
                         pid = reader("PID")
-                        pwInfo1 = reader("ptWebSite").ToString
-                        pwInfo2 = reader("ptUserName").ToString
-                        pwInfo3 = reader("ptPassword").ToString
-                        pwInfo4 = reader("ptSiteURL").ToString
+                        siteName = reader("ptWebSite").ToString
+                        userName = reader("ptUserName").ToString
+                        password = reader("ptPassword").ToString
+                        siteURL = reader("ptSiteURL").ToString
 
                         'Add PwInfo Colum data to Data Grid
-                        dgvPWInfo.Rows.Add(pid, pwInfo1, pwInfo2, pwInfo3, pwInfo4)
+                        dgvPWInfo.Rows.Add(pid, siteName, userName, password, siteURL)
 
                         rowLines = rowLines + 1                      'Accumulator for number of DataGrid Entries 
 
@@ -162,8 +162,8 @@ Public Class frmViewInfo
 
                 'Add line(s) if less than 15 (Short Grid)
                 If rowLines <= 15 Then
-                    imah = 15 - rowLines
-                    For i = 1 To imah
+                    blankRows = 15 - rowLines
+                    For i = 1 To blankRows
                         'add blank row
                         dgvPWInfo.Rows.Add(" ")
                     Next
