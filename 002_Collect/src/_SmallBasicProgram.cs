@@ -11,7 +11,7 @@ internal sealed class _SmallBasicProgram
     /// <summary>
     /// Splash opacity, stepped 0, 5, ... 100 and then once more to 105, which ends the splash loop.
     /// </summary>
-    private static Primitive o;
+    private static Primitive opacity;
 
     private static Primitive title;
 
@@ -37,12 +37,12 @@ internal sealed class _SmallBasicProgram
     private static Primitive box10na;
 
     /// <summary>
-    /// r and p hold the Resume and Pause button handles. The loop compares them with click to
-    /// detect a pause.
+    /// resumeButton and pauseButton hold the Resume and Pause button handles. The loop compares
+    /// them with click to detect a pause.
     /// </summary>
-    private static Primitive r;
+    private static Primitive resumeButton;
 
-    private static Primitive p;
+    private static Primitive pauseButton;
 
     /// <summary>
     /// Always ends up in 1000–9999 after the adjustment in the loop.
@@ -141,7 +141,7 @@ internal sealed class _SmallBasicProgram
 
     /// <summary>
     /// Handle of the most recently clicked button. Only the callback writes it and nothing clears
-    /// it, so after Resume it stays equal to r until Pause is clicked again.
+    /// it, so after Resume it stays equal to resumeButton until Pause is clicked again.
     /// </summary>
     private static Primitive click;
 
@@ -157,7 +157,7 @@ internal sealed class _SmallBasicProgram
     internal static void _Main()
     {
         Microsoft.SmallBasic.Library.Internal.SmallBasicApplication.BeginProgram();
-        o = 0;
+        opacity = 0;
         // The layout uses absolute coordinates sized for 500 by 525, so resizing is turned off.
         Microsoft.SmallBasic.Library.GraphicsWindow.CanResize = 0;
         while (true)
@@ -176,11 +176,11 @@ internal sealed class _SmallBasicProgram
             Microsoft.SmallBasic.Library.Shapes.Move(title, 170, 239);
             Microsoft.SmallBasic.Library.Shapes.Zoom(title, 2, 2);
             // In this library, opacity 0 is fully transparent and 100 fully opaque.
-            Microsoft.SmallBasic.Library.Shapes.SetOpacity(title, o);
-            o += 5;
+            Microsoft.SmallBasic.Library.Shapes.SetOpacity(title, opacity);
+            opacity += 5;
             // The check comes after the increment, so the frame at 100 is drawn before the loop
-            // ends with o at 105.
-            if (Primitive.ConvertToBoolean(o > 100))
+            // ends with opacity at 105.
+            if (Primitive.ConvertToBoolean(opacity > 100))
             {
                 // Removes the last, fully opaque splash text before the layout is drawn.
                 Microsoft.SmallBasic.Library.GraphicsWindow.Clear();
@@ -210,10 +210,10 @@ internal sealed class _SmallBasicProgram
         Microsoft.SmallBasic.Library.Controls.SetSize(box8na, 200, 25);
         box10na = Microsoft.SmallBasic.Library.Controls.AddTextBox(290, 425);
         Microsoft.SmallBasic.Library.Controls.SetSize(box10na, 200, 25);
-        r = Microsoft.SmallBasic.Library.Controls.AddButton("Resume", 390, 475);
-        Microsoft.SmallBasic.Library.Controls.SetSize(r, 80, 25);
-        p = Microsoft.SmallBasic.Library.Controls.AddButton("Pause", 300, 475);
-        Microsoft.SmallBasic.Library.Controls.SetSize(p, 83, 25);
+        resumeButton = Microsoft.SmallBasic.Library.Controls.AddButton("Resume", 390, 475);
+        Microsoft.SmallBasic.Library.Controls.SetSize(resumeButton, 80, 25);
+        pauseButton = Microsoft.SmallBasic.Library.Controls.AddButton("Pause", 300, 475);
+        Microsoft.SmallBasic.Library.Controls.SetSize(pauseButton, 83, 25);
         // Font size affects only text drawn afterwards, so it must come before the labels.
         Microsoft.SmallBasic.Library.GraphicsWindow.FontSize = 13;
         Microsoft.SmallBasic.Library.GraphicsWindow.DrawText(140, 28, "4 character numerical:");
@@ -1275,15 +1275,15 @@ internal sealed class _SmallBasicProgram
             Microsoft.SmallBasic.Library.Controls.SetTextBoxText(box10na, string.Concat(nana1, nana2, nana3, nana4, nana5, nana6, nana7, nana8, nana9, nana10));
             // Pause is checked only after all nine boxes are written, so the frozen values are the
             // complete set from this pass.
-            if (Primitive.ConvertToBoolean(p == click))
+            if (Primitive.ConvertToBoolean(pauseButton == click))
             {
                 // The click sound marks entering the pause; the one after the wait marks leaving
                 // it.
                 Microsoft.SmallBasic.Library.Sound.PlayClick();
                 // Waits in 1 ms steps until the callback records Resume. Clicking Pause again
-                // while paused leaves it waiting. After Resume, click stays r, so the loop keeps
-                // generating until Pause is clicked again.
-                while (!Primitive.ConvertToBoolean(r == click))
+                // while paused leaves it waiting. After Resume, click stays resumeButton, so the loop
+                // keeps generating until Pause is clicked again.
+                while (!Primitive.ConvertToBoolean(resumeButton == click))
                 {
                     Microsoft.SmallBasic.Library.Program.Delay(1);
                 }
