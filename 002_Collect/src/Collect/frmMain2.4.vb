@@ -19,9 +19,9 @@ Partial Public Class frmMain2
         Dim lColumnPitch As Integer
         Dim lPageNumber As Integer
         Dim lColumnNumber As Integer
-        Dim lMaxColumnWidth As Integer
+        Dim lFieldHeight As Integer
         Dim lPageCounter As Integer = MaxPage
-        Dim lPictureLeftOffset As Integer = 90
+        Dim lControlLeftOffset As Integer = 90
 
         'empty these flags to indicate where to display the field
         For iX = 0 To modMain.aFieldDefinitions.Count - 1
@@ -36,30 +36,30 @@ Partial Public Class frmMain2
         lColumnNumber = 1
         lPageNumber = 1
         lColumnPitch = 260
-        lMaxColumnWidth = 0
+        lFieldHeight = 0
 
         'traverse all fields and position controls depending on the type of data to be displayed in each
         For iX = 0 To modMain.aFieldDefinitions.Count - 1
-            ' This value is the vertical space the field will take, not a width. It equals the
+            ' This value is the vertical space the field will take. It equals the
             ' step the field adds below: 25 for every field, plus 80 for images (105) or 50 for
             ' text (75). Keep these numbers in step, or a field can run past the bottom of the
             ' panel.
-            lMaxColumnWidth = 0
+            lFieldHeight = 0
             oFieldDefinition = aFieldDefinitions.Item(iX)
             Select Case oFieldDefinition.Type
                 Case "image"
-                    lMaxColumnWidth = 105
+                    lFieldHeight = 105
                 Case "text"
-                    lMaxColumnWidth = 75
+                    lFieldHeight = 75
                 Case Else
-                    lMaxColumnWidth = 25
+                    lFieldHeight = 25
             End Select
 
             ' Wraps to a new column when the field's reserved height would pass 15 pixels above
             ' the panel's bottom. The next column starts 260 pixels to the right. For example,
             ' with a 400-pixel panel, a text field at top 320 needs 320 + 75 = 395 > 385, so it
             ' moves to the next column at top 10.
-            If lTopOffset + lMaxColumnWidth > Me.pnlWork.Height - 15 Then
+            If lTopOffset + lFieldHeight > Me.pnlWork.Height - 15 Then
                 lTopOffset = 10
                 lColumnNumber += 1
                 lLeftOffset += lColumnPitch
@@ -75,17 +75,17 @@ Partial Public Class frmMain2
                 Case "boolean"
                     With CType(GetControlByTypeAndNumber("chk", iX), CheckBox)
                         .Top = lTopOffset - 4
-                        .Left = lLeftOffset + lPictureLeftOffset
+                        .Left = lLeftOffset + lControlLeftOffset
                     End With
                 Case "money"
                     With CType(GetControlByTypeAndNumber("txt", iX), TextBox)
                         .Top = lTopOffset
-                        .Left = lLeftOffset + lPictureLeftOffset
+                        .Left = lLeftOffset + lControlLeftOffset
                     End With
                 Case "image"
                     With CType(GetControlByTypeAndNumber("pic", iX), PictureBox)
                         .Top = lTopOffset
-                        .Left = lLeftOffset + lPictureLeftOffset
+                        .Left = lLeftOffset + lControlLeftOffset
                     End With
                     With CType(GetControlByTypeAndNumber("btnAddPic", iX), PictureBox)
                         .Top = lTopOffset
@@ -93,7 +93,7 @@ Partial Public Class frmMain2
                         ' image loader never makes the picture wider than 100, so a loaded image
                         ' does not cover them. Each following button sits 17 pixels below the one
                         ' above it.
-                        .Left = lLeftOffset + lPictureLeftOffset + 100
+                        .Left = lLeftOffset + lControlLeftOffset + 100
                     End With
                     With CType(GetControlByTypeAndNumber("btnReset", iX), PictureBox)
                         .Top = CType(GetControlByTypeAndNumber("btnAddPic", iX), PictureBox).Top + 17
@@ -110,7 +110,7 @@ Partial Public Class frmMain2
                 Case "text"
                     With CType(GetControlByTypeAndNumber("txt", iX), TextBox)
                         .Top = lTopOffset
-                        .Left = lLeftOffset + lPictureLeftOffset
+                        .Left = lLeftOffset + lControlLeftOffset
                     End With
                     'button location depends on length of text box (usually multi-line,which is resizable)
                     With CType(GetControlByTypeAndNumber("btnExpand", iX), PictureBox)
@@ -124,12 +124,12 @@ Partial Public Class frmMain2
                 Case "int"
                     With CType(GetControlByTypeAndNumber("txt", iX), TextBox)
                         .Top = lTopOffset
-                        .Left = lLeftOffset + lPictureLeftOffset
+                        .Left = lLeftOffset + lControlLeftOffset
                     End With
                 Case "date"
                     With CType(GetControlByTypeAndNumber("txt", iX), TextBox)
                         .Top = lTopOffset
-                        .Left = lLeftOffset + lPictureLeftOffset
+                        .Left = lLeftOffset + lControlLeftOffset
                     End With
                     With CType(GetControlByTypeAndNumber("btnLookupDate", iX), PictureBox)
                         .Left = CType(GetControlByTypeAndNumber("txt", iX), TextBox).Left + CType(GetControlByTypeAndNumber("txt", iX), TextBox).Width + 2
@@ -142,7 +142,7 @@ Partial Public Class frmMain2
                     If oFieldDefinition.Lookup And Not oFieldDefinition.AllowMultiple Then
                         With CType(GetControlByTypeAndNumber("cbo", iX), ComboBox)
                             .Top = lTopOffset
-                            .Left = lLeftOffset + lPictureLeftOffset
+                            .Left = lLeftOffset + lControlLeftOffset
                         End With
                         With CType(GetControlByTypeAndNumber("btnAddItem", iX), PictureBox)
 
@@ -152,7 +152,7 @@ Partial Public Class frmMain2
                     Else
                         With CType(GetControlByTypeAndNumber("txt", iX), TextBox)
                             .Top = lTopOffset
-                            .Left = lLeftOffset + lPictureLeftOffset
+                            .Left = lLeftOffset + lControlLeftOffset
                         End With
 
                         If oFieldDefinition.Lookup And oFieldDefinition.AllowMultiple Then
@@ -284,7 +284,7 @@ Partial Public Class frmMain2
                     frm.mode = "add"
                     frm.DataName = sComboName
                     frm.lblItem.Text = "Description"
-                    frm.Text = "Add New " & CStr(oFieldDefinition.DisplayName)
+                    frm.Text = "Add New " & oFieldDefinition.DisplayName
                     frm.ShowDialog()
 
                     If LastItemAdded <> "" Then
@@ -346,7 +346,7 @@ Partial Public Class frmMain2
                             'look-up has been checked
                             Dim frm As New frmMultiSelectLookup
 
-                            frm.Text = "Select " & CStr(oFieldDefinition.PluralName)
+                            frm.Text = "Select " & oFieldDefinition.PluralName
                             frm.SelectedItems = oTextBox.Text
                             frm.ReturnToControl = oTextBox
                             frm.DataName = oFieldDefinition.Name
@@ -359,7 +359,7 @@ Partial Public Class frmMain2
                             frm.ReturnToControl = oTextBox
                             frm.DataName = oFieldDefinition.Name
                             frm.DisplayName = oFieldDefinition.DisplayName
-                            frm.Text = "Select " & CStr(oFieldDefinition.DisplayName)
+                            frm.Text = "Select " & oFieldDefinition.DisplayName
                             frm.ShowDialog()
                         End If
                         ' Marks the record changed only when the lookup dialog actually changed
@@ -446,7 +446,7 @@ Partial Public Class frmMain2
         frm.mode = "add"
         frm.DataName = sName
         frm.lblItem.Text = "Description"
-        frm.Text = "Add New " & CStr(oFieldDefinition.DisplayName)
+        frm.Text = "Add New " & oFieldDefinition.DisplayName
         frm.ShowDialog()
 
         If LastItemAdded <> "" Then
