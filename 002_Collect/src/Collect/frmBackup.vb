@@ -37,9 +37,8 @@ Public Class frmBackup
 
         ' Check that they entered a path to backup into.
         If Trim(txtPath.Text) = "" Then
-            ' Style 0 shows an OK button only. The button is still enabled here, so nothing needs
-            ' restoring.
-            MsgBox("Enter a path to backup to.", 0, "Info")
+            ' The button is still enabled here, so nothing needs restoring.
+            MsgBox("Enter a path to backup to.", MsgBoxStyle.OkOnly, "Info")
             txtPath.Focus()
             Exit Sub
         End If
@@ -51,7 +50,7 @@ Public Class frmBackup
         If Not System.IO.Directory.Exists(txtPath.Text) Then
 
             ' Path doesn't exist, ask user if we should create it.
-            If MsgBox("The path you entered does not exist.  Create it?", 4, "Question") = MsgBoxResult.Yes Then
+            If MsgBox("The path you entered does not exist.  Create it?", MsgBoxStyle.YesNo, "Question") = MsgBoxResult.Yes Then
                 Try
                     System.IO.Directory.CreateDirectory(txtPath.Text)
                 Catch ex As Exception
@@ -79,7 +78,7 @@ Public Class frmBackup
         btnBackup.Enabled = True
 
         ' Tell them backup is complete, when it is.
-        If bComplete Then MsgBox("Backup complete.", 0, "Info")
+        If bComplete Then MsgBox("Backup complete.", MsgBoxStyle.OkOnly, "Info")
 
         ' Exit.
         Me.Close()
@@ -143,7 +142,6 @@ Public Class frmBackup
         Dim oDataRecord As DataRecord
         Dim sField As String
         Dim lFieldIndex As Integer
-        Dim lFieldCount As Integer
         Dim lFieldDefinitionIndex As Integer
         Dim oFieldDefinition As FieldDefinition
         Dim sFieldValue As String
@@ -169,8 +167,7 @@ Public Class frmBackup
                     If oFieldDefinition.Type = "image" Then
 
                         ' Look for image field in client record.
-                        lFieldCount = oDataRecord.Fields.Count - 1
-                        For lFieldIndex = 0 To lFieldCount
+                        For lFieldIndex = 0 To oDataRecord.Fields.Count - 1
 
                             ' Get field name and value.
                             sField = CStr(oDataRecord.Fields.Item(lFieldIndex))

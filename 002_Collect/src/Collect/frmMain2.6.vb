@@ -4,17 +4,17 @@ Partial Public Class frmMain2
 
 	Private Sub PutDataOnPage()
 
-		Dim lvl1 As FieldDefinition
-		Dim O As FieldImage
+		Dim lFieldDef As FieldDefinition
+		Dim oFieldImage As FieldImage
 
 		' Walk backwards because entries are removed from aBitmap inside the loop. This frees the
 		' previous item's pictures before new ones are loaded.
 		For i As Integer = aBitmap.Count - 1 To 0 Step -1
 			Try
-				O = CType(aBitmap(i), FieldImage)
-				If (Not O.oBitmap Is Nothing) Then
+				oFieldImage = CType(aBitmap(i), FieldImage)
+				If (Not oFieldImage.oBitmap Is Nothing) Then
 					Try
-						O.oBitmap.Dispose()
+						oFieldImage.oBitmap.Dispose()
 					Catch ex As Exception
 					End Try
 				End If
@@ -22,7 +22,7 @@ Partial Public Class frmMain2
 			End Try
 			' The entry is removed even when Dispose failed, so the list never keeps stale
 			' bitmaps.
-			aBitmap.Remove(O)
+			aBitmap.Remove(oFieldImage)
 		Next
 
 		' Clearing LastName lets MoveDataFromArrayToControl record the first text value loaded and
@@ -31,12 +31,12 @@ Partial Public Class frmMain2
 		LastIndex = -1
 
 		For intFieldNumber As Integer = 0 To aFieldDefinitions.Count - 1
-			lvl1 = CType(aFieldDefinitions(intFieldNumber), FieldDefinition)
-			Select Case lvl1.Type
+			lFieldDef = CType(aFieldDefinitions(intFieldNumber), FieldDefinition)
+			Select Case lFieldDef.Type
 				Case "image"
 					Dim txt As TextBox
 					txt = GetControlByTypeAndNumber("txt", intFieldNumber)
-					MoveDataFromArrayToControl(lvl1.Name, txt)
+					MoveDataFromArrayToControl(lFieldDef.Name, txt)
 					Dim pic As PictureBox
 					pic = GetControlByTypeAndNumber("pic", intFieldNumber)
 
@@ -58,32 +58,32 @@ Partial Public Class frmMain2
 					Else
 						Try
 							pic.SizeMode = PictureBoxSizeMode.Normal
-							O = New FieldImage
-							O.ImageIndex = lvl1.ImageIndex
-							O.oBitmap = New Bitmap(sFileName)
-							O.Extension = modPath.FileExtension(sFileName)
-							O.Filename = sFileName
+							oFieldImage = New FieldImage
+							oFieldImage.ImageIndex = lFieldDef.ImageIndex
+							oFieldImage.oBitmap = New Bitmap(sFileName)
+							oFieldImage.Extension = modPath.FileExtension(sFileName)
+							oFieldImage.Filename = sFileName
 
-							If (Not O.oBitmap Is Nothing) Then
+							If (Not oFieldImage.oBitmap Is Nothing) Then
 								Dim lWidth As Long
 								Dim lHeight As Long
-								Dim l As Double
-								lWidth = CLng(O.oBitmap.PhysicalDimension.Width)
-								lHeight = CLng(O.oBitmap.PhysicalDimension.Height)
+								Dim dImageRatio As Double
+								lWidth = CLng(oFieldImage.oBitmap.PhysicalDimension.Width)
+								lHeight = CLng(oFieldImage.oBitmap.PhysicalDimension.Height)
 								' When the height is zero the ratio stays 0, and the picture keeps
 								' its raw size.
 								If (lHeight > 0) Then
-									l = lWidth / lHeight
+									dImageRatio = lWidth / lHeight
 								End If
 
 								'set the longer side to 100 pixels.  Calculate & set the other side
 								If (lWidth < lHeight) Then
 									lHeight = 100
-									lWidth = CLng(lHeight * l)
+									lWidth = CLng(lHeight * dImageRatio)
 								Else
-									If (l <> 0) Then
+									If (dImageRatio <> 0) Then
 										lWidth = 100
-										lHeight = CLng(lWidth / l)
+										lHeight = CLng(lWidth / dImageRatio)
 									End If
 								End If
 								pic.Width = CInt(lWidth)
@@ -91,11 +91,11 @@ Partial Public Class frmMain2
 								pic.SizeMode = PictureBoxSizeMode.StretchImage
 								' The bitmap stays in use by the picture box and is tracked in
 								' aBitmap, so it is disposed on the next load.
-								pic.Image = O.oBitmap
+								pic.Image = oFieldImage.oBitmap
 								pic.Visible = True
 							End If
 
-							aBitmap.Add(O)
+							aBitmap.Add(oFieldImage)
 
 						Catch ex As Exception
 							ShowErrorMessage(ex)
@@ -105,32 +105,32 @@ Partial Public Class frmMain2
 				Case "boolean"
 					Dim chk As CheckBox
 					chk = GetControlByTypeAndNumber("chk", intFieldNumber)
-					MoveDataFromArrayToCheckbox(lvl1.Name, chk)
+					MoveDataFromArrayToCheckbox(lFieldDef.Name, chk)
 				Case "money"
 					Dim txt As TextBox
 					txt = GetControlByTypeAndNumber("txt", intFieldNumber)
-					MoveDataFromArrayToControl(lvl1.Name, txt)
+					MoveDataFromArrayToControl(lFieldDef.Name, txt)
 				Case "date"
 					Dim txt As TextBox
 					txt = GetControlByTypeAndNumber("txt", intFieldNumber)
-					MoveDataFromArrayToControl(lvl1.Name, txt)
+					MoveDataFromArrayToControl(lFieldDef.Name, txt)
 				Case "int"
 					Dim txt As TextBox
 					txt = GetControlByTypeAndNumber("txt", intFieldNumber)
-					MoveDataFromArrayToControl(lvl1.Name, txt)
+					MoveDataFromArrayToControl(lFieldDef.Name, txt)
 				Case "text"
 					Dim txt As TextBox
 					txt = GetControlByTypeAndNumber("txt", intFieldNumber)
-					MoveDataFromArrayToControl(lvl1.Name, txt)
+					MoveDataFromArrayToControl(lFieldDef.Name, txt)
 				Case Else
-					If (lvl1.Lookup And Not lvl1.AllowMultiple) Then
+					If (lFieldDef.Lookup And Not lFieldDef.AllowMultiple) Then
 						Dim cbo As ComboBox
 						cbo = GetControlByTypeAndNumber("cbo", intFieldNumber)
-						MoveDataFromArrayToControl(lvl1.Name, cbo)
+						MoveDataFromArrayToControl(lFieldDef.Name, cbo)
 					Else
 						Dim txt As TextBox
 						txt = GetControlByTypeAndNumber("txt", intFieldNumber)
-						MoveDataFromArrayToControl(lvl1.Name, txt)
+						MoveDataFromArrayToControl(lFieldDef.Name, txt)
 					End If
 			End Select
 		Next
@@ -154,12 +154,12 @@ Partial Public Class frmMain2
 		Dim i As Integer
 		Dim inx As Integer
 		Dim l As FieldDefinition
-		Dim lvl1 As String
+		Dim lsFieldName As String
 
 		sSearch = asName & "="
 		inx = GetControlNumber(oChk.Name)
 		l = CType(aFieldDefinitions(inx), FieldDefinition)
-		lvl1 = l.Name
+		lsFieldName = l.Name
 		Dim sRetVal As String
 
 		sRetVal = ""
@@ -167,8 +167,8 @@ Partial Public Class frmMain2
 			' Fields are stored as "name=value". The name is matched without regard to case and
 			' must be followed by "=", so "Year" matches "year=1999" (giving "1999") but not
 			' "Years=3". The name comes from the field at the control's number.
-			If (LCase(Mid(CStr(dr.Fields(i)), 1, Len(lvl1) + 1)) = LCase(lvl1 & "=")) Then
-				sRetVal = Mid(CStr(dr.Fields(i)), Len(lvl1) + 2)
+			If (LCase(Mid(CStr(dr.Fields(i)), 1, Len(lsFieldName) + 1)) = LCase(lsFieldName & "=")) Then
+				sRetVal = Mid(CStr(dr.Fields(i)), Len(lsFieldName) + 2)
 				Exit For
 			End If
 		Next
@@ -194,18 +194,18 @@ Partial Public Class frmMain2
 		Dim i As Integer
 		Dim inx As Integer
 		Dim l As FieldDefinition
-		Dim lvl1 As String
+		Dim lsFieldName As String
 
 		sSearch = asName & "="
 		inx = GetControlNumber(oCtl.Name)
 		l = CType(aFieldDefinitions(inx), FieldDefinition)
-		lvl1 = l.Name
+		lsFieldName = l.Name
 		Dim sRetVal As String
 
 		sRetVal = ""
 		For i = 0 To dr.Fields.Count - 1
-			If (LCase(Mid(CStr(dr.Fields(i)), 1, Len(lvl1) + 1)) = LCase(lvl1 & "=")) Then
-				sRetVal = Mid(CStr(dr.Fields(i)), Len(lvl1) + 2)
+			If (LCase(Mid(CStr(dr.Fields(i)), 1, Len(lsFieldName) + 1)) = LCase(lsFieldName & "=")) Then
+				sRetVal = Mid(CStr(dr.Fields(i)), Len(lsFieldName) + 2)
 				Exit For
 			End If
 		Next
@@ -231,8 +231,8 @@ Partial Public Class frmMain2
 				If (oCtl.Text = sRetVal) Then
 					' do nothing
 				Else
-					AddItemToLookupFile(lvl1, sRetVal, False)
-					RepopulateCombo(lvl1, False)
+					AddItemToLookupFile(lsFieldName, sRetVal, False)
+					RepopulateCombo(lsFieldName, False)
 					oCtl.Text = sRetVal
 				End If
 			End If
@@ -262,12 +262,12 @@ Partial Public Class frmMain2
 	Private Sub ReadData(ByVal asValue As String)
 		ShowSearchMessage()
 
-		Dim lvl1 As FieldDefinition
-		lvl1 = CType(aFieldDefinitions(0), FieldDefinition)
+		Dim lFieldDef As FieldDefinition
+		lFieldDef = CType(aFieldDefinitions(0), FieldDefinition)
 
 		DataFileOpenRead()
 		dr = New DataRecord
-		DataFileReadRecord(dr, lvl1.Name, asValue)
+		DataFileReadRecord(dr, lFieldDef.Name, asValue)
 		DataFileClose()
 
 	End Sub
@@ -275,7 +275,7 @@ Partial Public Class frmMain2
 	Public Sub ClearForm()
 		Dim i As Integer
 		Dim j As Integer
-		Dim lvl1 As FieldDefinition
+		Dim lFieldDef As FieldDefinition
 
 		For i = 0 To pnlWork.Controls.Count - 1
 			'set varchar to ""
@@ -301,8 +301,8 @@ Partial Public Class frmMain2
 
 		'loop thru the checkboxes that may not be on the page.
 		For j = 0 To aFieldDefinitions.Count() - 1
-			lvl1 = CType(aFieldDefinitions(j), FieldDefinition)
-			If (lvl1.Type = "boolean") Then
+			lFieldDef = CType(aFieldDefinitions(j), FieldDefinition)
+			If (lFieldDef.Type = "boolean") Then
 				Dim chk As CheckBox
 				chk = GetControlByTypeAndNumber("chk", j)
 				chk.Checked = False
@@ -386,12 +386,10 @@ Partial Public Class frmMain2
 		Dim i As Integer
 		Dim l As FieldDefinition
 		Dim oCtl As Control
-		Dim lType As String
 
 		For i = 0 To aFieldDefinitions.Count - 1
 			l = CType(aFieldDefinitions(i), FieldDefinition)
-			lType = l.Type
-			Select Case lType
+			Select Case l.Type
 				Case "boolean"
 					'skip it
 				Case "money"
@@ -574,10 +572,10 @@ Partial Public Class frmMain2
 						Return False
 					End If
 
-					Dim lvl1 As FieldDefinition
+					Dim lFieldDef As FieldDefinition
 
 					'get the field definition for the first field
-					lvl1 = CType(aFieldDefinitions(0), FieldDefinition)
+					lFieldDef = CType(aFieldDefinitions(0), FieldDefinition)
 
 					'code below added in version 2.0.9
 					SetChangesMade(False)
@@ -585,7 +583,7 @@ Partial Public Class frmMain2
 					' A rename is saved as a delete by the name loaded with the page, then an
 					' insert. When the delete fails, nothing is inserted, the list is left alone
 					' and the record stays in edit mode.
-					If (DataFileDelete(lvl1.Name, Me.LastName, True) = True) Then
+					If (DataFileDelete(lFieldDef.Name, Me.LastName, True) = True) Then
 						DataFileInsert(dr)
 						'don't need to worry about a dependant lookup
 						'by this point, it should be in the data file

@@ -14,7 +14,7 @@ Partial Public Class frmMain2
             If Not fi.oBitmap Is Nothing Then
                 Try
                     fi.oBitmap.Dispose()
-                Catch exCannotDeleteFile As Exception
+                Catch ex As Exception
                 End Try
             End If
             aBitmap.Remove(fi)
@@ -180,7 +180,7 @@ Partial Public Class frmMain2
                             ' control whose name starts with "txt", not this image field's own
                             ' text.
                             For liIndex = 0 To pnlWork.Controls.Count - 1
-                                ctl = CType(pnlWork.Controls.Item(liIndex), Control)
+                                ctl = pnlWork.Controls.Item(liIndex)
                                 If Mid(ctl.Name, 1, 3) = "txt" Then
                                     lcGoodUserImage = ctl.Text
                                     Exit For
@@ -278,7 +278,6 @@ Partial Public Class frmMain2
     End Function
 
     Private Function RandomImageName(ByVal asName As String, ByVal asExtension As String) As String
-        Dim lcNewImagename As String
         Dim lcRandomNumberAsString As String
         Dim liLoop As Integer
         Dim lcStringPart As String
@@ -307,9 +306,7 @@ nextchar:
         liRandomNumber = CInt(Rnd(1) * 10000)
         lcRandomNumberAsString = Format(liRandomNumber, "00000")
         lcRandomNumberAsString = Mid(lcRandomNumberAsString, 2, 4)
-        lcNewImagename = lcStringPart & lcRandomNumberAsString & "." & asExtension
-
-        Return lcNewImagename
+        Return lcStringPart & lcRandomNumberAsString & "." & asExtension
 
     End Function
 

@@ -22,15 +22,15 @@ Partial Module modMain
     Public aSpecialFieldSorts As ArrayList
 	
 	''' <summary>
-	''' Style 16 shows the critical-stop icon. asMsg is appended after a blank line.
+	''' asMsg is appended after a blank line.
 	''' </summary>
 	Public Sub ShowErrorMessage(ByVal ex As Exception, Optional ByVal asMsg As String = Nothing)
 		
 		If Not asMsg Is Nothing Then
 			
-			MsgBox(ex.Message & vbNewLine & vbNewLine & asMsg, 16, "Error")
+			MsgBox(ex.Message & vbNewLine & vbNewLine & asMsg, MsgBoxStyle.Critical, "Error")
 		Else
-			MsgBox(ex.Message, 16, "Error")
+			MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
 		End If
 		
 	End Sub
