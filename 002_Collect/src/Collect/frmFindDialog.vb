@@ -12,16 +12,16 @@ Public Class frmFindDialog
 
     Private Sub frmFindDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim r1 As Integer
+        Dim iIndex As Integer
         Dim FieldDefinition As FieldDefinition
-        Dim FieldName As String
+        Dim SavedDisplayName As String
 
         If AppIcon IsNot Nothing Then Icon = AppIcon
-        FieldName = GetSettingFromFile(REGAPP, "Settings", "FindDisplayName", "")
+        SavedDisplayName = GetSettingFromFile(REGAPP, "Settings", "FindDisplayName", "")
         'Load available fields
-        For r1 = 0 To aFieldDefinitions.Count - 1
+        For iIndex = 0 To aFieldDefinitions.Count - 1
 
-            FieldDefinition = aFieldDefinitions.Item(r1)
+            FieldDefinition = aFieldDefinitions.Item(iIndex)
             If FieldDefinition.Searchable Then
                 lstItem.Items.Add(FieldDefinition.DisplayName)
             End If
@@ -29,8 +29,8 @@ Public Class frmFindDialog
         Next
         ' Reselect the field used last; if it is no longer listed, nothing is selected and Find
         ' asks for one.
-        For r1 = 0 To lstItem.Items.Count - 1
-            If lstItem.Items(r1) = FieldName Then lstItem.SelectedIndex = r1 : Exit For
+        For iIndex = 0 To lstItem.Items.Count - 1
+            If lstItem.Items(iIndex) = SavedDisplayName Then lstItem.SelectedIndex = iIndex : Exit For
         Next
 
         txtFind.Text = GetSettingFromFile(REGAPP, "Settings", "FindValue", "")
@@ -53,14 +53,14 @@ Public Class frmFindDialog
             Exit Sub
         End If
 
-        Dim r1 As Integer
+        Dim iIndex As Integer
         Dim FieldDefinition As FieldDefinition
 
         ' Wrap in * wildcards, which Load strips off again next time; abc becomes *abc*.
         txtFind.Text = "*" & txtFind.Text & "*"
-        For r1 = 0 To aFieldDefinitions.Count - 1
+        For iIndex = 0 To aFieldDefinitions.Count - 1
 
-            FieldDefinition = aFieldDefinitions.Item(r1)
+            FieldDefinition = aFieldDefinitions.Item(iIndex)
 
             ' The list holds display names, so map the choice back to the field's Name; the first
             ' match wins.

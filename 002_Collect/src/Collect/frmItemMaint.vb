@@ -37,13 +37,13 @@ Public Class frmItemMaint
 		' Any mode other than add or edit just closes the form.
 		Select Case LCase(mode)
 			Case "add"
-				Dim b As Boolean
-				b = False
-				modLookup.AddItemToLookupFile(DataName, txtItem.Text, b)
+				Dim bItemExists As Boolean
+				bItemExists = False
+				modLookup.AddItemToLookupFile(DataName, txtItem.Text, bItemExists)
 
 				If Not mfrmSetupLookup Is Nothing Then
-					' The lists gain the item only if b is still False after AddItemToLookupFile.
-					If Not b Then
+					' The lists gain the item only if bItemExists is still False after AddItemToLookupFile.
+					If Not bItemExists Then
 						mfrmSetupLookup.lstItem.Items.Add(txtItem.Text)
 					End If
 
@@ -56,7 +56,7 @@ Public Class frmItemMaint
 				End If
 
 				If Not mfrmMultiSelectLookup Is Nothing Then
-					If Not b Then
+					If Not bItemExists Then
 						' The new entry is added already checked.
 						mfrmMultiSelectLookup.chklstItem.Items.Add(txtItem.Text, True)
 					End If

@@ -53,7 +53,7 @@ Public Class frmMultiSelectLookup
         Dim CurrentItem As String
         Dim i As Integer
         Dim ex As Exception
-        Dim selectedItem As Boolean
+        Dim bChecked As Boolean
 
         If AppIcon IsNot Nothing Then
             Me.Icon = AppIcon
@@ -62,13 +62,13 @@ Public Class frmMultiSelectLookup
         ' set up a flag for allowing cancel of lookup
         CancelMultiSelectLookup = True
 
-        Dim iLast As Integer
+        Dim iPos As Integer
 
         aSelected = New ArrayList  ' clean this up
         ' break up currently selected items into pieces and put into aSelected
-        For iLast = 1 To Len(SelectedItems)
-            If Mid(SelectedItems, iLast, 1) <> MultiItemDelimiter Then
-                CurrentItem = CurrentItem & Mid(SelectedItems, iLast, 1)
+        For iPos = 1 To Len(SelectedItems)
+            If Mid(SelectedItems, iPos, 1) <> MultiItemDelimiter Then
+                CurrentItem = CurrentItem & Mid(SelectedItems, iPos, 1)
             Else
                 CurrentItem = VB.Trim(CurrentItem)
                 If CurrentItem <> "" Then
@@ -76,7 +76,7 @@ Public Class frmMultiSelectLookup
                 End If
                 CurrentItem = ""
             End If
-        Next iLast
+        Next iPos
         CurrentItem = VB.Trim(CurrentItem)
         If CurrentItem <> "" Then
             aSelected.Add(CurrentItem)
@@ -118,7 +118,7 @@ Public Class frmMultiSelectLookup
         ' if the item is in the selected list, 
         ' check that item.
         While Not EOF(FileHandle)
-            selectedItem = False
+            bChecked = False
             CurrentItem = LineInput(FileHandle)
             ' Blank lines in the file are skipped.
             If CurrentItem <> "" Then
@@ -126,10 +126,10 @@ Public Class frmMultiSelectLookup
                 For i = aSelected.Count - 1 To 0 Step -1
                     If LCase(VB.Trim(aSelected.Item(i))) = LCase(VB.Trim(CurrentItem)) Then
                         aSelected.Remove(aSelected.Item(i))
-                        selectedItem = True
+                        bChecked = True
                     End If
                 Next i
-                chklstItem.Items.Add(CurrentItem, selectedItem)
+                chklstItem.Items.Add(CurrentItem, bChecked)
             End If
         End While
         FileClose(FileHandle)

@@ -17,7 +17,7 @@ Public Class frmSetupReportDialog
   End Sub
 
   Public oMainForm2 As frmMain2
-  Private Sub frmSetupDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+  Private Sub frmSetupReportDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
     If Not (AppIcon Is Nothing) Then
       Me.Icon = AppIcon
     End If
@@ -61,15 +61,13 @@ Public Class frmSetupReportDialog
       Exit Sub
     End If
     Dim iCounter As Integer
-    Dim sItem As String
     Dim oRptDef As ReportDefinition
 
     ' The definition index passed to Report is found by title because of the sorted list;
     ' duplicate titles resolve to the first definition.
     For iCounter = 0 To aSetupReportDefinitions.Count - 1
       oRptDef = DirectCast(aSetupReportDefinitions(iCounter), ReportDefinition)
-      sItem = oRptDef.Title
-      If sItem = lstItem.SelectedItem Then
+      If oRptDef.Title = lstItem.SelectedItem Then
         SaveSettingToFile(REGAPP, "Settings", "SetupReportTitle", CStr(lstItem.SelectedItem))
         With oMainForm2
           Report(.PrintPreviewDialog1, iCounter, True)

@@ -33,9 +33,7 @@ Public Class frmStartOver
   End Sub
 
   Private Sub btnStartOver_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartOver.Click
-    Dim iResult As Integer
-    iResult = MsgBox("Are you sure you want to erase all of your data?", MsgBoxStyle.YesNo, "Question")
-    If iResult = MsgBoxResult.Yes Then
+    If MsgBox("Are you sure you want to erase all of your data?", MsgBoxStyle.YesNo, "Question") = MsgBoxResult.Yes Then
       StartOver()
     End If
     Me.Close()
@@ -44,8 +42,8 @@ Public Class frmStartOver
     Dim iIndex As Integer
     Dim oFDef As FieldDefinition = Nothing
     Dim oRec As DataRecord
-    Dim iRecCount As Integer
-    Dim sRec As String
+    Dim iField As Integer
+    Dim sField As String
     Dim sMidRec As String
     Dim sImageName As String
 
@@ -68,13 +66,13 @@ Public Class frmStartOver
         For iIndex = 0 To aFieldDefinitions.Count - 1
           oFDef = DirectCast(aFieldDefinitions(iIndex), FieldDefinition)
           If oFDef.Type = "image" Then
-            For iRecCount = 0 To oRec.Fields.Count - 1
-              sRec = CStr(oRec.Fields(iRecCount))
+            For iField = 0 To oRec.Fields.Count - 1
+              sField = CStr(oRec.Fields(iField))
               ' Fields are stored as name=value and matched ignoring case; for field "Photo",
               ' "photo=a.jpg" matches the 6-character prefix and yields "a.jpg".
-              sMidRec = Mid(LCase(sRec), 1, Len(oFDef.Name) + 1)
+              sMidRec = Mid(LCase(sField), 1, Len(oFDef.Name) + 1)
               If sMidRec = LCase(oFDef.Name) + "=" Then
-                sImageName = Mid(sRec, Len(oFDef.Name) + 2)
+                sImageName = Mid(sField, Len(oFDef.Name) + 2)
                 If sImageName <> "" Then
                   EraseFile(StripBackSlash(PathName(CurrentDatabasePath)) & "\images\" & sImageName)
                 End If

@@ -66,7 +66,7 @@ Public Class frmZoomImage
 		Dim ldRatio As Double
 		Dim iHeight As Integer
 		Dim iWidth As Integer
-		Dim iNewHeight As Integer
+		Dim iTargetSize As Integer
 		
 		' Nothing and "" both mean there is no image, and the form stays blank.
 		If Filename Is Nothing Then
@@ -97,25 +97,25 @@ Public Class frmZoomImage
 				iWidth = Panel1.Width - 16
 				
 				If iHeight < iWidth Then
-					iNewHeight = iHeight
+					iTargetSize = iHeight
 				Else
-					iNewHeight = iWidth
+					iTargetSize = iWidth
 				End If
 				
 				' The longer side of the image gets the target and the other side follows the
 				' ratio. For an 800x600 image, the ratio is 1.333 and 353 wide gives 265 high.
 				If Me.Panel1.Height < Me.Panel1.Width Then
 					If lWidth >= lHeight Then
-						lWidth = iNewHeight
+						lWidth = iTargetSize
 						lHeight = lWidth / ldRatio
 					Else
-						lHeight = iNewHeight
+						lHeight = iTargetSize
 						lWidth = lHeight * ldRatio
 					End If
 				Else
 					' A zero ratio leaves the image's own dimensions.
 					If ldRatio Then
-						lWidth = iNewHeight
+						lWidth = iTargetSize
 						lHeight = lWidth / ldRatio
 					End If
 				End If

@@ -95,14 +95,14 @@ Module modDate
     Function CDateUS(ByVal asDate As String) As Date
 
         Dim iIndex As Integer
-        Dim iDay As Integer
-        Dim iSeperator As Integer
         Dim iMonth As Integer
+        Dim iSeperator As Integer
+        Dim iDay As Integer
         Dim tmp As String
         Dim iYear As Integer
 
 
-        iDay = 0
+        iMonth = 0
         iSeperator = 0
         tmp = ""
         iYear = 0
@@ -111,11 +111,11 @@ Module modDate
             If Mid(asDate, iIndex, 1) = "/" Or Mid(asDate, iIndex, 1) = "." Or Mid(asDate, iIndex, 1) = "-" Then
                 Select Case iSeperator
                     Case 0
-                        iDay = Val(tmp)
+                        iMonth = Val(tmp)
                         tmp = ""
                         iSeperator = iSeperator + 1
                     Case 1
-                        iMonth = Val(tmp)
+                        iDay = Val(tmp)
                         tmp = ""
                         iSeperator = iSeperator + 1
                 End Select
@@ -124,12 +124,12 @@ Module modDate
             End If
         Next iIndex
         If iSeperator = 2 Then iYear = Val(tmp)
-        If iDay = 0 Or iMonth = 0 Or iYear = 0 Then
+        If iMonth = 0 Or iDay = 0 Or iYear = 0 Then
             CDateUS = New Date
         Else
             ' The first field is passed as the month and the second as the day, so "03/07/1999"
             ' gives 7 March 1999. An out-of-range value throws here.
-            CDateUS = New Date(iYear, iDay, iMonth)
+            CDateUS = New Date(iYear, iMonth, iDay)
         End If
 
     End Function

@@ -57,12 +57,12 @@ Module modLookup
     Public Sub AddItemToLookupFile(ByVal asDataName As String, _
                                    ByVal asItem As String, ByRef abItemExists As Boolean)
 
-        Dim MyPath As String = StripBackSlash(PathName(CurrentDatabasePath))
-        Dim TempPath As String = StripBackSlash(PathName(Application.ExecutablePath))
-        Dim MyPath2 As String = MyPath & "\" & asDataName & ".txt"
-        Dim TempPath2 As String = TempPath & "\" & asDataName & ".default"
-        Dim MyPath2Tmp As String = MyPath2 & ".tmp"
-        Dim MyPath2Bak As String = MyPath2 & ".bak"
+        Dim sDatabaseFolder As String = StripBackSlash(PathName(CurrentDatabasePath))
+        Dim sProgramFolder As String = StripBackSlash(PathName(Application.ExecutablePath))
+        Dim sLookupFile As String = sDatabaseFolder & "\" & asDataName & ".txt"
+        Dim sDefaultFile As String = sProgramFolder & "\" & asDataName & ".default"
+        Dim sLookupTmp As String = sLookupFile & ".tmp"
+        Dim sLookupBak As String = sLookupFile & ".bak"
 
         Dim hFileIn, hFileOut As Integer
         Dim aLine As String
@@ -70,28 +70,28 @@ Module modLookup
 
         ' A missing list is seeded from the .default file beside the executable, or else created
         ' empty, so the read below has a file.
-        If Not File.Exists(MyPath2) Then
-            If File.Exists(TempPath2) Then
+        If Not File.Exists(sLookupFile) Then
+            If File.Exists(sDefaultFile) Then
                 Try
-                    File.Copy(TempPath2, MyPath2)
+                    File.Copy(sDefaultFile, sLookupFile)
                 Catch ex As Exception
                     ShowErrorMessage(ex)
                     Return
                 End Try
             Else
                 hFileIn = FreeFile()
-                FileOpen(hFileIn, MyPath2, OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
+                FileOpen(hFileIn, sLookupFile, OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
                 FileClose(hFileIn)
             End If
         End If
 
 
         hFileIn = FreeFile()
-        FileOpen(hFileIn, MyPath2, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
+        FileOpen(hFileIn, sLookupFile, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
         fo = fo + 1
 
         abItemExists = False
-        If File.Exists(MyPath2) Then
+        If File.Exists(sLookupFile) Then
             Do While Not EOF(hFileIn)
                 aLine = LineInput(hFileIn)
                 If aLine <> "" Then
@@ -105,7 +105,7 @@ Module modLookup
 
 
         hFileOut = FreeFile()
-        FileOpen(hFileOut, MyPath2Tmp, OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
+        FileOpen(hFileOut, sLookupTmp, OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
         fo = fo + 1
 
         ' Create a new modified file (in tmp file).
@@ -118,9 +118,9 @@ Module modLookup
             ' Reopened to copy from the first line, since the duplicate check may have stopped
             ' partway.
             hFileIn = FreeFile()
-            FileOpen(hFileIn, MyPath2, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
+            FileOpen(hFileIn, sLookupFile, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
             fo = fo + 1
-            If File.Exists(MyPath2) Then
+            If File.Exists(sLookupFile) Then
                 Do While Not EOF(hFileIn)
                     aLine = LineInput(hFileIn)
                     ' Blank lines are dropped from the rewritten list.
@@ -144,7 +144,7 @@ Module modLookup
         ' Nothing was added: keep the primary file and drop the tmp file.
         If abItemExists Then
             Try
-                File.Delete(MyPath2Tmp)
+                File.Delete(sLookupTmp)
             Catch ex As Exception
                 ShowErrorMessage(ex)
             End Try
@@ -153,8 +153,8 @@ Module modLookup
 
         ' Remove old backup file,
         Try
-            If File.Exists(MyPath2Bak) Then
-                Kill(MyPath2Bak)
+            If File.Exists(sLookupBak) Then
+                Kill(sLookupBak)
             End If
         Catch ex As Exception
             ShowErrorMessage(ex)
@@ -164,14 +164,14 @@ Module modLookup
         Try
             ' File.Move fails when the target exists, so the primary is moved aside first; the
             ' .bak keeps the old list until the new file is in place.
-            File.Move(MyPath2, MyPath2Bak)
+            File.Move(sLookupFile, sLookupBak)
         Catch ex As Exception
             ShowErrorMessage(ex)
         End Try
 
         ' move modified file to primary file,
         Try
-            File.Move(MyPath2Tmp, MyPath2)
+            File.Move(sLookupTmp, sLookupFile)
         Catch ex As Exception
             ShowErrorMessage(ex)
             ' The backup is then the only copy of the list, so it is kept.
@@ -180,7 +180,7 @@ Module modLookup
 
         ' then remove backup file.
         Try
-            File.Delete(MyPath2Bak)
+            File.Delete(sLookupBak)
         Catch ex As Exception
             ShowErrorMessage(ex)
         End Try

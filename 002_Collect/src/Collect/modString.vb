@@ -30,12 +30,12 @@ Module modString
 
     ' ********************************************************************************
     '   LeftZeroFill: Pads out a number with zeroes
-    '   Params      : asIN      Integer     the number to be padded
+    '   Params      : aiIn      Integer     the number to be padded
     '               : aiLen     Integer     the desired length of the output string
     '   Returns      String
     ' ********************************************************************************
 
-    Public Function LeftZeroFill(ByVal asIn As Integer, ByVal aiLen As Integer) As String
+    Public Function LeftZeroFill(ByVal aiIn As Integer, ByVal aiLen As Integer) As String
         Dim s As String
         Dim i As Integer
 
@@ -44,22 +44,22 @@ Module modString
         Next
         ' Keeps the rightmost aiLen characters, so 42 at 5 gives "00042" and 12345 at 3 gives
         ' "345".
-        LeftZeroFill = Right(s & CStr(asIn), aiLen)
+        LeftZeroFill = Right(s & CStr(aiIn), aiLen)
 
     End Function
 
     Public Function StripAlpha(ByVal asIn As String) As String
         Dim i As Integer
-        Dim iNegative As Boolean
+        Dim bNegative As Boolean
         Dim s As String
         Dim lPound As Long
         ' A leading bracket marks an accounting-style negative, so "(1.50)" ends as "-1.50".
         If Mid(asIn, 1, 1) = "(" Then asIn = "-" & asIn
-        iNegative = False
+        bNegative = False
         For i = 1 To Len(asIn)
             ' A minus anywhere makes the result negative, and the sign is put back once at the
             ' front.
-            If Mid(asIn, i, 1) = "-" Then iNegative = True
+            If Mid(asIn, i, 1) = "-" Then bNegative = True
             If Asc(Mid(asIn, i, 1)) = 163 Then
                 lPound = 1
             Else
@@ -71,7 +71,7 @@ Module modString
                 End If
             End If
         Next
-        If iNegative Then s = "-" & s
+        If bNegative Then s = "-" & s
         ' If no character survives and no sign was seen, s was never assigned and Nothing is
         ' returned.
         StripAlpha = s
