@@ -79,7 +79,7 @@ Module modIO
         Dim sComplete As String
         Dim sTextLine As String
         Dim sMultiLineName As String
-        Dim sFound2 As String
+        Dim sFieldValue As String
         Dim i As Integer
         Dim iFB As Integer
         Dim fd As FieldDefinition
@@ -115,16 +115,16 @@ Module modIO
 
                 Else
 
-                    sFound2 = ""
+                    sFieldValue = ""
                     For i = 0 To aDR.Fields.Count - 1
                         ' A non-empty FindReportDataname takes precedence, and asDataname is then
                         ' ignored.
                         If FindReportDataname <> "" Then
                             If LCase(VB.Mid(CStr(aDR.Fields.Item(i)), 1, Len(FindReportDataname) + 1)) = LCase(FindReportDataname & "=") Then
-                                sFound2 = VB.Mid(CStr(aDR.Fields.Item(i)), Len(FindReportDataname) + 2)
+                                sFieldValue = VB.Mid(CStr(aDR.Fields.Item(i)), Len(FindReportDataname) + 2)
                                 ' The stored value and the wanted values may both hold several
                                 ' delimited items. One shared item is enough.
-                                If MultiValueExistInMultiValue(sFound2, FindReportDatavalues) Then bFound = True
+                                If MultiValueExistInMultiValue(sFieldValue, FindReportDatavalues) Then bFound = True
                                 Exit For
                             End If
                         Else
@@ -133,8 +133,8 @@ Module modIO
                             If asDataname = "*" Then
                                 iPos = InStr(CStr(aDR.Fields.Item(i)), "=")
                                 If iPos > 0 Then
-                                    sFound2 = VB.Mid(CStr(aDR.Fields.Item(i)), iPos + 1)
-                                    If LCase(sFound2) Like LCase(asDatavalue) Then
+                                    sFieldValue = VB.Mid(CStr(aDR.Fields.Item(i)), iPos + 1)
+                                    If LCase(sFieldValue) Like LCase(asDatavalue) Then
                                         bFound = True
                                         Exit For
                                     End If
@@ -143,11 +143,11 @@ Module modIO
                                 ' The name is compared as a case-insensitive "name=" prefix, and
                                 ' only the first field with that prefix is tested.
                                 If LCase(VB.Mid(CStr(aDR.Fields.Item(i)), 1, Len(asDataname) + 1)) = LCase(asDataname & "=") Then
-                                    sFound2 = VB.Mid(CStr(aDR.Fields.Item(i)), Len(asDataname) + 2)
+                                    sFieldValue = VB.Mid(CStr(aDR.Fields.Item(i)), Len(asDataname) + 2)
                                     Try
                                         ' Like throws on a malformed pattern, and that case is
                                         ' treated as a match.
-                                        If LCase(sFound2) Like LCase(asDatavalue) Then bFound = True
+                                        If LCase(sFieldValue) Like LCase(asDatavalue) Then bFound = True
                                     Catch excep As Exception
                                         bFound = True
                                     End Try
@@ -421,19 +421,19 @@ Module modIO
     Public Function DataFileDelete(ByVal asDataname As String, ByVal asDatavalue As String, ByVal abDeleteOnlyChangedImages As Boolean) As Boolean
         ' Purpose: This function will take the datastore and copy it to 
         ' a new datastore without the record requested.
-        Dim i As Integer
+        Dim iPos As Integer
         Dim sDelValue As String
         Dim fd As FieldDefinition
         Dim bDelete As Boolean
         Dim bFoundDelete As Boolean
-        Dim bStartDelete As Boolean
+        Dim bKeepRecord As Boolean
         Dim bFound As Boolean
         Dim dr As DataRecord
         Dim sDataFileAndPath As String
         Dim sTmpFileAndPath As String
         Dim sBakFileAndPath As String
         Dim sImageCopy As String
-        Dim iPos1 As Integer
+        Dim iField As Integer
         Dim sFName As String
         Dim sFVal As String
         Dim sAllImages As String
@@ -444,7 +444,7 @@ Module modIO
         sTmpFileAndPath = StripBackSlash(PathName(CurrentDatabasePath)) & "\" & CollectionType & "data.tmp"
         sBakFileAndPath = StripBackSlash(PathName(CurrentDatabasePath)) & "\" & CollectionType & "data.bak"
         bFound = False
-        bStartDelete = False
+        bKeepRecord = False
 
         ' Check for a left over tmp file, just erase it
         If System.IO.File.Exists(sTmpFileAndPath) Then
@@ -466,16 +466,16 @@ Module modIO
             dr = New DataRecord
             DataFileReadRecord(dr)
             ' True means the record is kept. A match on the delete field clears it.
-            bStartDelete = True
+            bKeepRecord = True
 
             ' Check for the index value
             sAllImages = ""
             sDelValue = ""
-            For iPos1 = 0 To dr.Fields.Count - 1
-                i = InStr(CStr(dr.Fields.Item(iPos1)), "=")
-                If i > 0 Then
-                    sFName = VB.Mid(CStr(dr.Fields.Item(iPos1)), 1, i - 1)
-                    sFVal = VB.Mid(CStr(dr.Fields.Item(iPos1)), i + 1)
+            For iField = 0 To dr.Fields.Count - 1
+                iPos = InStr(CStr(dr.Fields.Item(iField)), "=")
+                If iPos > 0 Then
+                    sFName = VB.Mid(CStr(dr.Fields.Item(iField)), 1, iPos - 1)
+                    sFVal = VB.Mid(CStr(dr.Fields.Item(iField)), iPos + 1)
                     ' With abDeleteOnlyChangedImages set, only image fields whose bitmap entry
                     ' still needs copying from temp are erased.
                     If abDeleteOnlyChangedImages Then
@@ -495,14 +495,14 @@ Module modIO
                         ' We found the record to delete
                         If LCase(sFVal) = LCase(asDatavalue) Then
                             bFoundDelete = True
-                            bStartDelete = False
+                            bKeepRecord = False
 
                         End If
                     End If
                 End If
-            Next iPos1
+            Next iField
 
-            If bStartDelete Then
+            If bKeepRecord Then
                 DataFileWriteRecord(dr)
 
             Else
@@ -579,7 +579,7 @@ Module modIO
         Dim hCurrentInd As Integer
         Dim sData As String
         Dim bDeleteOK As Boolean
-        Dim bFound As Boolean
+        Dim bKeepLine As Boolean
         Dim sIndexPath As String
         Dim sTmpPath As String
         Dim sBakPath As String
@@ -588,7 +588,7 @@ Module modIO
         sTmpPath = StripBackSlash(PathName(CurrentDatabasePath)) & "\" & CollectionType & "index.tmp"
         sBakPath = StripBackSlash(PathName(CurrentDatabasePath)) & "\" & CollectionType & "index.bak"
         bDeleteOK = False
-        bFound = False
+        bKeepLine = False
 
         If System.IO.File.Exists(sTmpPath) Then
             Try
@@ -609,12 +609,12 @@ Module modIO
 
         Do While Not EOF(hCurrentInd)
             sData = LineInput(hCurrentInd)
-            bFound = True
+            bKeepLine = True
             If LCase(Trim(sData)) = LCase(Trim(asValue)) Then
                 bDeleteOK = True
-                bFound = False
+                bKeepLine = False
             End If
-            If bFound Then PrintLine(hNewInd, sData)
+            If bKeepLine Then PrintLine(hNewInd, sData)
         Loop
         FileClose(hCurrentInd)
         FileClose(hNewInd)
@@ -848,7 +848,7 @@ Module modIO
         Dim bIsText As Boolean
         Dim bResult As Boolean
         Dim iPos As Integer
-        Dim sField1, sField2, sFieldtype, sType As String
+        Dim sField1, sField2, sDefinedName, sType As String
 
         bResult = False
 
@@ -857,7 +857,7 @@ Module modIO
             For i = 0 To aDR.Fields.Count - 1
                 sField1 = ""
                 sField2 = ""
-                sFieldtype = ""
+                sDefinedName = ""
                 iPos = InStr(aDR.Fields.Item(i), "=")
                 If iPos > 0 Then
                     sField1 = VB.Mid(aDR.Fields.Item(i), 1, iPos - 1)
@@ -869,7 +869,7 @@ Module modIO
                     ' The field name is written as spelled in the definition, not as spelled in
                     ' the record.
                     If LCase(fd.Name) = LCase(sField1) Then
-                        sFieldtype = fd.Name
+                        sDefinedName = fd.Name
                         Exit For
                     End If
                 Next j
@@ -877,7 +877,7 @@ Module modIO
                 bIsDate = False
                 bIsText = False
                 ' A field that matches no definition is written as it stands.
-                sType = If(sFieldtype = "", "", fd.Type)
+                sType = If(sDefinedName = "", "", fd.Type)
                 If sType = "date" Then
                     bIsDate = True
                 ElseIf sType = "text" Then
@@ -886,7 +886,7 @@ Module modIO
                 ' Dates are stored in I/O form and converted back to display form on read.
                 If bIsDate Then
                     ' A date must be normalized for storage
-                    PrintLine(hDataOut, sFieldtype & "=" & ConvertStringDateToIOString(sField2))
+                    PrintLine(hDataOut, sDefinedName & "=" & ConvertStringDateToIOString(sField2))
 
                 ElseIf bIsText Then
                     ' Write out a special text record.
@@ -897,7 +897,7 @@ Module modIO
                     ' it encounters the "</text>" line.
                     ' That makes it a lot safer for the data record.
 
-                    PrintLine(hDataOut, "<text:" & sFieldtype & ">")
+                    PrintLine(hDataOut, "<text:" & sDefinedName & ">")
                     ' A value containing CRLF is written as several physical lines. The reader
                     ' joins them again up to </text>.
                     PrintLine(hDataOut, sField2)

@@ -541,8 +541,8 @@ GetNextLine:
       Dim Position As Integer = 0
       Dim s As String = ""
 
-      Dim Col As Integer = 0
-      Dim SortField As String = ""
+      Dim DataElement As Integer = 0
+      Dim DataField As String = ""
 
       Dim SortedFlag As Boolean = False
       Dim SumFlag As Boolean = False
@@ -557,9 +557,9 @@ GetNextLine:
         asReportLine = ""
       End If
 
-      Dim SortFieldNumber As String = ""
+      Dim DataElementDigits As String = ""
       Dim asterrixCounter As Integer = 0
-      Dim parenthesisclosedCounter As Integer = 0
+      Dim parenthesisCounter As Integer = 0
 
       ' Walks the segment one character at a time. Text after the first asterisk and before any
       ' parenthesis becomes the field name. Digits inside the first parenthesis become the column
@@ -567,16 +567,16 @@ GetNextLine:
       ' DataField "Name" and DataElement 2.
       For k = 1 To Len(s)
         If Mid(s, k, 1) = "(" Or Mid(s, k, 1) = ")" Then
-          parenthesisclosedCounter = parenthesisclosedCounter + 1
+          parenthesisCounter = parenthesisCounter + 1
         Else
           If Mid(s, k, 1) = "*" Then
             asterrixCounter = asterrixCounter + 1
           Else
-            If asterrixCounter = 1 And parenthesisclosedCounter = 0 Then
-              SortField = SortField & Mid(s, k, 1)
+            If asterrixCounter = 1 And parenthesisCounter = 0 Then
+              DataField = DataField & Mid(s, k, 1)
             End If
-            If asterrixCounter = 1 And parenthesisclosedCounter = 1 Then
-              SortFieldNumber = SortFieldNumber & Mid(s, k, 1)
+            If asterrixCounter = 1 And parenthesisCounter = 1 Then
+              DataElementDigits = DataElementDigits & Mid(s, k, 1)
             End If
           End If
         End If
@@ -589,14 +589,14 @@ GetNextLine:
 
       ' Val reads only the leading number. A segment without a parenthesis keeps DataElement -1,
       ' the whole value, so "*Lookup:Site*" gives DataElement -1 and DataField "Lookup:Site".
-      Col = CInt(Val(SortFieldNumber))
-      If SortFieldNumber = "" Then Col = -1
+      DataElement = CInt(Val(DataElementDigits))
+      If DataElementDigits = "" Then DataElement = -1
 
       If s <> "" Then
         Dim reportDataColumn As ReportDataColumn
         reportDataColumn = New ReportDataColumn
-        reportDataColumn.DataElement = Col
-        reportDataColumn.DataField = SortField
+        reportDataColumn.DataElement = DataElement
+        reportDataColumn.DataField = DataField
         reportDataColumn.Sorted = SortedFlag
         reportDataColumn.CalculateSum = SumFlag
         aReportDataColumns.Add(reportDataColumn)
@@ -620,7 +620,7 @@ GetNextLine:
     Dim newDisplayName As String = ""
     Dim newType As String = ""
     Dim newLen As Integer = 0
-    Dim DefaultType As String = ""
+    Dim newDefaults As String = ""
     Dim newLookup As Boolean = False
     Dim newMulti As Boolean = False
     Dim UpperCase As Boolean = False
@@ -663,13 +663,13 @@ GetNextLine:
     ' the line.
     Pos = InStr(LCase(asLine), "<defaults=")
     If Pos > 0 Then
-      DefaultType = Mid(asLine, Pos)
-      Pos = InStr(DefaultType, "=")
+      newDefaults = Mid(asLine, Pos)
+      Pos = InStr(newDefaults, "=")
       If Pos > 0 Then
-        DefaultType = Mid(DefaultType, Pos + 1)
-        Pos = InStr(DefaultType, ">")
+        newDefaults = Mid(newDefaults, Pos + 1)
+        Pos = InStr(newDefaults, ">")
         If Pos > 0 Then
-          DefaultType = Left(DefaultType, Pos - 1)
+          newDefaults = Left(newDefaults, Pos - 1)
         End If
       End If
     End If
@@ -754,7 +754,7 @@ GetNextLine:
         .PluralName = newDisplayName & "s"
       End If
       .Len = newLen
-      .Defaults = DefaultType
+      .Defaults = newDefaults
       .AllowMultiple = newMulti
       .Type = newType
       .Lookup = newLookup
@@ -795,8 +795,8 @@ GetNextLine:
 #End Region
 
 #Region "Error Message"
-  Public Function ShowErrorMessageContinue(ByVal x As Exception) As Boolean
-    If MsgBox("Error. " & x.Message & vbCrLf & "Continue processing?", MsgBoxStyle.YesNo, "Error") = MsgBoxResult.Yes Then
+  Public Function ShowErrorMessageContinue(ByVal ex As Exception) As Boolean
+    If MsgBox("Error. " & ex.Message & vbCrLf & "Continue processing?", MsgBoxStyle.YesNo, "Error") = MsgBoxResult.Yes Then
       Return True
     Else
       Return False

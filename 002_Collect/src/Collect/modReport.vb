@@ -259,7 +259,7 @@ Module modReport
 		Dim sTemp As String
 		Dim sHead As String
 		Dim sPct As String
-		Dim sType As String
+		Dim sColumnName As String
 		Dim rc As ReportColumn
 		Dim ratio As Double
 		Dim x As Integer
@@ -272,7 +272,7 @@ Module modReport
 			start = 0
 			sHead = ""
 			sPct = ""
-			sType = ""
+			sColumnName = ""
 			start = InStr(sTemp, ",")
 			If start > 0 Then
 				sHead = Mid(sTemp, 1, start - 1)
@@ -283,15 +283,15 @@ Module modReport
 			End If
 			start = InStr(sHead, "%")
 			If start > 0 Then
-				sType = Mid(sHead, 1, start - 1)
+				sColumnName = Mid(sHead, 1, start - 1)
 				sPct = Mid(sHead, start + 1)
 			Else
-				sType = sHead
+				sColumnName = sHead
 				sPct = "15"
 			End If
 			If sHead <> "" Then
 				rc = New ReportColumn
-				rc.Heading = sType
+				rc.Heading = sColumnName
 				rc.Pct = Val(sPct)
 				j = j + rc.Pct
 				aReportColumns.Add(rc)
@@ -314,7 +314,7 @@ Module modReport
 			rc.x1 = x
 			' On a page 850 wide the printable width is 850-35-65 = 750, so a 40% column is 300
 			' wide. Each following column starts 2 past the end of the previous one.
-			rc.x2 = x + (CDbl(rc.Pct) / 100 * (PageWidth - LeftMargin - RightMargin))
+			rc.x2 = x + (rc.Pct / 100 * (PageWidth - LeftMargin - RightMargin))
 			x = rc.x2 + 2
 		Next 
 		
@@ -322,7 +322,7 @@ Module modReport
 	
 	Private Sub BuildSimpleLookupDataArrayList(ByVal asReportLine As String)
 		Dim pos As Integer
-		Dim sReportLine As String
+		Dim sDefaultFile As String
 		Dim sFilename As String
 		Dim sReadname As String
 		Dim hLook As Integer
@@ -340,15 +340,15 @@ Module modReport
 		
 		sReadname = StripBackSlash(PathName(CurrentDatabasePath)) & "\" & sFilename & ".txt"
 		
-		sReportLine = StripBackSlash(PathName(System.Windows.Forms.Application.ExecutablePath)) & "\" & sFilename & ".default"
+		sDefaultFile = StripBackSlash(PathName(System.Windows.Forms.Application.ExecutablePath)) & "\" & sFilename & ".default"
 		
 		' The list file lives in the database folder. If it is missing, the .default file beside
 		' the program is copied in. If neither exists, an empty file is created and the report has
 		' no rows.
 		If Not System.IO.File.Exists(sReadname) Then
-			If System.IO.File.Exists(sReportLine) Then
+			If System.IO.File.Exists(sDefaultFile) Then
 				Try 
-					System.IO.File.Copy(sReportLine, sReadname)
+					System.IO.File.Copy(sDefaultFile, sReadname)
 				Catch ex As System.Exception
 					ShowErrorMessage(ex)
 					Exit Sub
@@ -431,14 +431,14 @@ Module modReport
 		Dim PD As New System.Drawing.Printing.PrintDocument
 		
 		If CurrentPrinterName <> "" Then
-			Dim INSI As Integer
-			For INSI = 0 To System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count - 1
+			Dim iPrinter As Integer
+			For iPrinter = 0 To System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count - 1
 				' The printer name is matched without regard to case. If the named printer is not
 				' installed, the default printer stays in use.
-				If LCase(CStr(System.Drawing.Printing.PrinterSettings.InstalledPrinters.Item(INSI))) = LCase(CurrentPrinterName) Then
+				If LCase(System.Drawing.Printing.PrinterSettings.InstalledPrinters.Item(iPrinter)) = LCase(CurrentPrinterName) Then
 					PD.PrinterSettings.PrinterName = CurrentPrinterName
 				End If
-			Next INSI
+			Next iPrinter
 		End If
 		
 		Dim paperSize1 As New System.Drawing.Printing.PaperSize("Letter", 850, 1100)
@@ -801,12 +801,12 @@ GotIt:
 		Dim PD As New System.Drawing.Printing.PrintDocument
 		
 		If CurrentPrinterName <> "" Then
-			Dim INSI As Integer
-			For INSI = 0 To System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count - 1
-				If LCase(CStr(System.Drawing.Printing.PrinterSettings.InstalledPrinters.Item(INSI))) = LCase(CurrentPrinterName) Then
+			Dim iPrinter As Integer
+			For iPrinter = 0 To System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count - 1
+				If LCase(System.Drawing.Printing.PrinterSettings.InstalledPrinters.Item(iPrinter)) = LCase(CurrentPrinterName) Then
 					PD.PrinterSettings.PrinterName = CurrentPrinterName
 				End If
-			Next INSI
+			Next iPrinter
 		End If
 		
 		Dim paperSize1 As New System.Drawing.Printing.PaperSize("Letter", 850, 1100)
@@ -1113,15 +1113,15 @@ GotIt:
 		Dim Work As Boolean
 		Dim sLine As String
 		Dim thisLine As Boolean
-		Dim space As String
+		Dim sWord As String
 		Dim sCarry As String
-		Dim xTemp As Integer
+		Dim iWrapWidth As Integer
 		
 		If aiMaxColWidth = 0 Then
 			' The default wrap width is 350-100 = 250, and lines break at 240.
-			xTemp = MaxColWidth - LabelColumnWidth
+			iWrapWidth = MaxColWidth - LabelColumnWidth
 		Else
-			xTemp = aiMaxColWidth
+			iWrapWidth = aiMaxColWidth
 		End If
 		
 		Work = False
@@ -1134,15 +1134,15 @@ GotIt:
 			PrintMultiLineText = True
 			Exit Function
 		End If
-		space = ""
+		sWord = ""
 		sLine = ""
 		thisLine = False
 		For i = 1 To Len(asValue)
 			c = Mid(asValue, i, 1)
 			If c = " " Then
-				space = ""
+				sWord = ""
 			Else
-				space = space & c
+				sWord = sWord & c
 			End If
 			
 			Select Case c
@@ -1152,20 +1152,20 @@ GotIt:
 					thisLine = True
 					sCarry = ""
 				Case Else
-					If g.MeasureString(sLine & c, aFont).Width <= (xTemp - 10) Then
+					If g.MeasureString(sLine & c, aFont).Width <= (iWrapWidth - 10) Then
 						sLine = sLine & c
 					Else
 						
 						If Not (Right(sLine, 1) = " ") Then
 							' A word longer than 5 characters is hyphenated at the edge. A shorter
 							' word moves whole to the next line.
-							If Len(space) > 5 Then
+							If Len(sWord) > 5 Then
 								sCarry = Right(sLine, 1) & c
 								sLine = Left(sLine, Len(sLine) - 1) & "-"
 								thisLine = True
 							Else
-								sLine = Left(sLine, Len(sLine) - Len(space))
-								sCarry = space
+								sLine = Left(sLine, Len(sLine) - Len(sWord))
+								sCarry = sWord
 								thisLine = True
 							End If
 						Else
