@@ -153,13 +153,13 @@ Partial Public Class frmMain2
 		Dim sSearch As String
 		Dim i As Integer
 		Dim inx As Integer
-		Dim l As FieldDefinition
+		Dim lFieldDef As FieldDefinition
 		Dim lsFieldName As String
 
 		sSearch = asName & "="
 		inx = GetControlNumber(oChk.Name)
-		l = CType(aFieldDefinitions(inx), FieldDefinition)
-		lsFieldName = l.Name
+		lFieldDef = CType(aFieldDefinitions(inx), FieldDefinition)
+		lsFieldName = lFieldDef.Name
 		Dim sRetVal As String
 
 		sRetVal = ""
@@ -193,13 +193,13 @@ Partial Public Class frmMain2
 		Dim sSearch As String
 		Dim i As Integer
 		Dim inx As Integer
-		Dim l As FieldDefinition
+		Dim lFieldDef As FieldDefinition
 		Dim lsFieldName As String
 
 		sSearch = asName & "="
 		inx = GetControlNumber(oCtl.Name)
-		l = CType(aFieldDefinitions(inx), FieldDefinition)
-		lsFieldName = l.Name
+		lFieldDef = CType(aFieldDefinitions(inx), FieldDefinition)
+		lsFieldName = lFieldDef.Name
 		Dim sRetVal As String
 
 		sRetVal = ""
@@ -384,19 +384,19 @@ Partial Public Class frmMain2
 	''' </summary>
 	Private Function HasRequiredFields() As Boolean
 		Dim i As Integer
-		Dim l As FieldDefinition
+		Dim lFieldDef As FieldDefinition
 		Dim oCtl As Control
 
 		For i = 0 To aFieldDefinitions.Count - 1
-			l = CType(aFieldDefinitions(i), FieldDefinition)
-			Select Case l.Type
+			lFieldDef = CType(aFieldDefinitions(i), FieldDefinition)
+			Select Case lFieldDef.Type
 				Case "boolean"
 					'skip it
 				Case "money"
 					oCtl = GetControlByTypeAndNumber("txt", i)
 					If (oCtl.Text = "") Then
-						If (l.Required = True) Then
-							ShowReqMsg(oCtl, l.DisplayName)
+						If (lFieldDef.Required = True) Then
+							ShowReqMsg(oCtl, lFieldDef.DisplayName)
 							Return False
 						End If
 					End If
@@ -405,42 +405,42 @@ Partial Public Class frmMain2
 				Case "text"
 					oCtl = GetControlByTypeAndNumber("txt", i)
 					If (oCtl.Text = "") Then
-						If (l.Required = True) Then
-							ShowReqMsg(oCtl, l.DisplayName)
+						If (lFieldDef.Required = True) Then
+							ShowReqMsg(oCtl, lFieldDef.DisplayName)
 							Return False
 						End If
 					End If
 				Case "int"
 					oCtl = GetControlByTypeAndNumber("txt", i)
 					If (oCtl.Text = "") Then
-						If (l.Required = True) Then
-							ShowReqMsg(oCtl, l.DisplayName)
+						If (lFieldDef.Required = True) Then
+							ShowReqMsg(oCtl, lFieldDef.DisplayName)
 							Return False
 						End If
 					End If
 				Case "date"
 					oCtl = GetControlByTypeAndNumber("txt", i)
 					If (oCtl.Text = "") Then
-						If (l.Required = True) Then
-							ShowReqMsg(oCtl, l.DisplayName)
+						If (lFieldDef.Required = True) Then
+							ShowReqMsg(oCtl, lFieldDef.DisplayName)
 							Return False
 						End If
 					End If
 
 				Case Else
-					If (l.Lookup And Not l.AllowMultiple) Then
+					If (lFieldDef.Lookup And Not lFieldDef.AllowMultiple) Then
 						oCtl = GetControlByTypeAndNumber("cbo", i)
 						If (oCtl.Text = "") Or (oCtl.Text = "(none)") Then
-							If (l.Required = True) Then
-								ShowReqMsg(oCtl, l.DisplayName)
+							If (lFieldDef.Required = True) Then
+								ShowReqMsg(oCtl, lFieldDef.DisplayName)
 								Return False
 							End If
 						End If
 					Else
 						oCtl = GetControlByTypeAndNumber("txt", i)
 						If (oCtl.Text = "") Then
-							If (l.Required = True) Then
-								ShowReqMsg(oCtl, l.DisplayName)
+							If (lFieldDef.Required = True) Then
+								ShowReqMsg(oCtl, lFieldDef.DisplayName)
 								Return False
 							End If
 						End If

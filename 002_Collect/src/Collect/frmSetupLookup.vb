@@ -60,7 +60,7 @@ Public Class frmSetupLookup
 
     Private Sub LoadData()
 
-        Dim temp As String
+        Dim sLine As String
         Dim sdatafile As String
         Dim sdefaultfile As String
         Dim fn As Integer
@@ -100,10 +100,10 @@ Public Class frmSetupLookup
         FileOpen(fn, sdatafile, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
         fo = fo + 1
         Do While Not EOF(fn)
-            temp = LineInput(fn)
+            sLine = LineInput(fn)
             ' Blank lines are skipped, so they never show as entries.
-            If temp <> "" Then
-                lstItem.Items.Add(temp)
+            If sLine <> "" Then
+                lstItem.Items.Add(sLine)
             End If
         Loop
         FileClose(fn)
